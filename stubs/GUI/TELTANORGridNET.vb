@@ -1,0 +1,230 @@
+' Stand-in for the maker's TELTANORGridNET: a WinForms DataGridView with the row and cell
+' helpers the program calls (add, set and read cells, move to a row, sort, clear, remove) and
+' OutputGrid, which writes the rows as shown to a CSV file in FileSaveLocation and tells the
+' user where it went in the form's status bar. Editable lets the user edit (editable columns)
+' by typing or F2; Dirty is raised when the user starts changing a cell. GridFont, HeaderFont
+' and RowHeight go to the grid's styles; the other designer settings are only held.
+Imports System.ComponentModel
+Imports System.IO
+Imports System.Text
+
+Namespace TELTANORSystem.GUI.Controls
+    Public Class TELTANORGridNET
+        Inherits DataGridView
+
+        Public Enum GridColumnType
+            Normal = 0
+            StringColumn = 1
+        End Enum
+
+        Public Event Dirty(ByVal Reason As String)
+
+        Public Property AllowAddNew As Boolean
+        Public Property AutoTabInReadOnlyCell As Boolean
+        Public Property ChangeCellOnRightClick As Boolean
+        Public Property ColumnType As GridColumnType
+        Public Property FileSaveLocation As String
+        Public Property GlobalGLDSYSDistrict As Object
+        Public Property GridBold As Boolean
+        Public Property GrowingCombo As Boolean
+        Public Property HeaderBold As Boolean
+        Public Property ImportAllowFixedLengthFile As Boolean
+        Public Property ImportAppendData As Boolean
+        Public Property ImportBypassRowsWithDuplicateData As Boolean
+        Public Property ImportColumns As Integer
+        Public Property ImportFileLocation As String
+        Public Property ImportFixedLengthFileFilter As String
+        Public Property ImportFixedLengthFileFilterCol As Integer
+        Public Property ImportMaximumRows As Integer
+        Public Property ImportProcessEveryAcctLine As Boolean
+        Public Property ImportRemoveHeader As Boolean
+        Public Property ImportReturnFixedLengthFileRow As Boolean
+        Public Property InterceptTabs As Boolean
+        Public Property JustCalculateNoOfPages As Boolean
+        Public Property Persistence As Boolean
+        Public Property PresetNewAccountClassColumnWithWildCards As Boolean
+        Public Property ProcessBackTabKeyPressed As Boolean
+        Public Property SmartCombo As Boolean
+        Public Property WordWrap As Boolean
+
+        ''' <summary>True lets the user edit cells by typing or F2; False only code edits.</summary>
+        Public Property Editable As Boolean
+            Get
+                Return Me.EditMode <> DataGridViewEditMode.EditProgrammatically
+            End Get
+            Set(ByVal value As Boolean)
+                Me.EditMode = If(value, DataGridViewEditMode.EditOnKeystrokeOrF2, DataGridViewEditMode.EditProgrammatically)
+            End Set
+        End Property
+
+        Public Property GridFont As Font
+            Get
+                Return Me.DefaultCellStyle.Font
+            End Get
+            Set(ByVal value As Font)
+                Me.DefaultCellStyle.Font = value
+            End Set
+        End Property
+
+        Public Property HeaderFont As Font
+            Get
+                Return Me.ColumnHeadersDefaultCellStyle.Font
+            End Get
+            Set(ByVal value As Font)
+                Me.ColumnHeadersDefaultCellStyle.Font = value
+            End Set
+        End Property
+
+        Public Property RowHeight As Integer
+            Get
+                Return Me.RowTemplate.Height
+            End Get
+            Set(ByVal value As Integer)
+                Me.RowTemplate.Height = value
+            End Set
+        End Property
+
+        Private _globalMoneyTextBox As TELTANORMoneyTextBoxControl
+
+        ''' <summary>The amount format of the grid's money columns.</summary>
+        Public ReadOnly Property GlobalMoneyTextBox As TELTANORMoneyTextBoxControl
+            Get
+                If _globalMoneyTextBox Is Nothing Then _globalMoneyTextBox = New TELTANORMoneyTextBoxControl
+                Return _globalMoneyTextBox
+            End Get
+        End Property
+
+        ''' <summary>Index of the current row, -1 when there is none.</summary>
+        Public ReadOnly Property RowIndex As Integer
+            Get
+                Return Me.CurrentCellAddress.Y
+            End Get
+        End Property
+
+        ''' <summary>Index of the current column, -1 when there is none.</summary>
+        Public ReadOnly Property ColIndex As Integer
+            Get
+                Return Me.CurrentCellAddress.X
+            End Get
+        End Property
+
+        Public Function GetCurrentRow() As Integer
+            Return Me.CurrentCellAddress.Y
+        End Function
+
+        Public Function GetCurrentColumn() As Integer
+            Return Me.CurrentCellAddress.X
+        End Function
+
+        ''' <summary>Makes row <paramref name="row"/> the current (and selected) row, keeping the
+        ''' current column. A row that does not exist throws.</summary>
+        Public Sub GoToRow(ByVal row As Integer)
+            Dim target As DataGridViewRow = Me.Rows(row)
+            Dim col As Integer = Me.CurrentCellAddress.X
+            If col < 0 OrElse Not Me.Columns(col).Visible Then
+                col = Me.Columns.GetFirstColumn(DataGridViewElementStates.Visible).Index
+            End If
+            Me.CurrentCell = target.Cells(col)
+            If Me.SelectionMode = DataGridViewSelectionMode.FullRowSelect Then target.Selected = True
+        End Sub
+
+        ''' <summary>Appends an empty row and returns its index.</summary>
+        Public Function AddRow() As Integer
+            Return Me.Rows.Add()
+        End Function
+
+        Public Sub SetCellValue(ByVal col As Integer, ByVal row As Integer, ByVal value As Object)
+            Me.Rows(row).Cells(col).Value = value
+        End Sub
+
+        Public Function GetCellValue(ByVal col As Integer, ByVal row As Integer) As Object
+            Return Me.Rows(row).Cells(col).Value
+        End Function
+
+        Public Sub RemoveRow(ByVal row As Integer)
+            Me.Rows.RemoveAt(row)
+        End Sub
+
+        ''' <summary>Removes every row.</summary>
+        Public Sub ClearGrid()
+            Me.Rows.Clear()
+        End Sub
+
+        ''' <summary>Sorts the rows by a column: descending for SortOrder.Descending, ascending
+        ''' otherwise.</summary>
+        Public Sub SortByColumn(ByVal col As Integer, ByVal order As SortOrder)
+            Dim direction As ListSortDirection = If(order = SortOrder.Descending, ListSortDirection.Descending, ListSortDirection.Ascending)
+            Me.Sort(Me.Columns(col), direction)
+        End Sub
+
+        ''' <summary>Writes the visible columns of every row, as shown, to a CSV file in
+        ''' FileSaveLocation (the temp folder when none is set), puts "Grid output saved to
+        ''' [file]" in the form's status bar and returns the file's path.</summary>
+        Public Function OutputGrid() As String
+            Dim folder As String = FileSaveLocation
+            If String.IsNullOrEmpty(folder) OrElse folder.Trim = "" Then folder = Path.GetTempPath()
+            folder = folder.TrimEnd("\"c, "/"c)
+            Directory.CreateDirectory(folder)
+            Dim fileName As String = Path.Combine(folder, Me.Name & "_" & Now.ToString("yyyyMMdd_HHmmss") & ".csv")
+
+            Dim cols As New List(Of DataGridViewColumn)
+            For Each c As DataGridViewColumn In Me.Columns
+                If c.Visible Then cols.Add(c)
+            Next
+            cols.Sort(Function(a, b) a.DisplayIndex.CompareTo(b.DisplayIndex))
+
+            Dim sb As New StringBuilder
+            sb.AppendLine(String.Join(",", cols.Select(Function(c) CsvField(c.HeaderText))))
+            For Each r As DataGridViewRow In Me.Rows
+                If r.IsNewRow Then Continue For
+                sb.AppendLine(String.Join(",", cols.Select(Function(c) CsvField(r.Cells(c.Index).FormattedValue))))
+            Next
+            File.WriteAllText(fileName, sb.ToString)
+
+            ShowStatus("Grid output saved to " & fileName)
+            Return fileName
+        End Function
+
+        Private Shared Function CsvField(ByVal value As Object) As String
+            Dim s As String = If(value Is Nothing, "", value.ToString)
+            If s.IndexOfAny(New Char() {","c, """"c, ControlChars.Cr, ControlChars.Lf}) >= 0 Then
+                s = """" & s.Replace("""", """""") & """"
+            End If
+            Return s
+        End Function
+
+        ''' <summary>Shows a message in the status bar of the form holding the grid: the
+        ''' stretching (else the first) label of its first status strip.</summary>
+        Private Sub ShowStatus(ByVal msg As String)
+            Dim strip As StatusStrip = FindStatusStrip(Me.FindForm())
+            If strip Is Nothing Then Exit Sub
+            Dim target As ToolStripStatusLabel = Nothing
+            For Each item As ToolStripItem In strip.Items
+                Dim lbl As ToolStripStatusLabel = TryCast(item, ToolStripStatusLabel)
+                If lbl Is Nothing Then Continue For
+                If target Is Nothing OrElse (lbl.Spring AndAlso Not target.Spring) Then target = lbl
+            Next
+            If target IsNot Nothing Then target.Text = msg
+        End Sub
+
+        Private Shared Function FindStatusStrip(ByVal parent As Control) As StatusStrip
+            If parent Is Nothing Then Return Nothing
+            For Each c As Control In parent.Controls
+                If TypeOf c Is StatusStrip Then Return DirectCast(c, StatusStrip)
+                Dim inner As StatusStrip = FindStatusStrip(c)
+                If inner IsNot Nothing Then Return inner
+            Next
+            Return Nothing
+        End Function
+
+        Protected Overrides Sub OnCurrentCellDirtyStateChanged(ByVal e As EventArgs)
+            MyBase.OnCurrentCellDirtyStateChanged(e)
+            If Me.IsCurrentCellDirty Then RaiseEvent Dirty("Cell changed")
+        End Sub
+
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing AndAlso _globalMoneyTextBox IsNot Nothing Then _globalMoneyTextBox.Dispose()
+            MyBase.Dispose(disposing)
+        End Sub
+    End Class
+End Namespace
