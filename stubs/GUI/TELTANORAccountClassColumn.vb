@@ -25,6 +25,23 @@ Namespace TELTANORSystem.GUI.Controls
                 Return GetType(String)
             End Get
         End Property
+
+        Public Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As DataGridViewCellStyle)
+            ' Each edit starts in account mode (the grid reuses its editor).
+            Dim ctl As TELTANORAccountClassEditingControl = TryCast(Me.DataGridView.EditingControl, TELTANORAccountClassEditingControl)
+            If ctl IsNot Nothing Then ctl.PseudoMode = False
+            If Type.GetType("Mono.Runtime") Is Nothing Then
+                MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+                Exit Sub
+            End If
+            ' Mono's text box cell would put its own text box in place of this cell's editor, so
+            ' the editor is set up here instead.
+            If ctl Is Nothing Then Exit Sub
+            ctl.EditingControlDataGridView = Me.DataGridView
+            ctl.EditingControlRowIndex = rowIndex
+            ctl.Text = If(initialFormattedValue Is Nothing, "", initialFormattedValue.ToString)
+            ctl.ApplyCellStyleToEditingControl(dataGridViewCellStyle)
+        End Sub
     End Class
 
     Public Class TELTANORAccountClassEditingControl

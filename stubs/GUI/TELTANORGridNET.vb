@@ -2,7 +2,7 @@
 ' helpers the program calls (add, set and read cells, move to a row, sort, clear, remove) and
 ' OutputGrid, which writes the rows as shown to a CSV file in FileSaveLocation and tells the
 ' user where it went in the form's status bar. Editable lets the user edit (editable columns)
-' by typing or F2; Dirty is raised when the user starts changing a cell. GridFont, HeaderFont
+' by typing or F2; Dirty is raised as the user changes a cell's text. GridFont, HeaderFont
 ' and RowHeight go to the grid's styles; the other designer settings are only held.
 Imports System.ComponentModel
 Imports System.IO
@@ -163,7 +163,7 @@ Namespace TELTANORSystem.GUI.Controls
         Public Function OutputGrid() As String
             Dim folder As String = FileSaveLocation
             If String.IsNullOrEmpty(folder) OrElse folder.Trim = "" Then folder = Path.GetTempPath()
-            folder = folder.TrimEnd("\"c, "/"c)
+            folder = folder.Replace("\"c, Path.DirectorySeparatorChar).TrimEnd(Path.DirectorySeparatorChar)
             Directory.CreateDirectory(folder)
             Dim fileName As String = Path.Combine(folder, Me.Name & "_" & Now.ToString("yyyyMMdd_HHmmss") & ".csv")
 
@@ -217,9 +217,44 @@ Namespace TELTANORSystem.GUI.Controls
             Return Nothing
         End Function
 
-        Protected Overrides Sub OnCurrentCellDirtyStateChanged(ByVal e As EventArgs)
-            MyBase.OnCurrentCellDirtyStateChanged(e)
-            If Me.IsCurrentCellDirty Then RaiseEvent Dirty("Cell changed")
+        Protected Overrides Sub OnEditingControlShowing(ByVal e As DataGridViewEditingControlShowingEventArgs)
+            ' The editor's text changing is the user changing the cell (Mono's grid raises no
+            ' CurrentCellDirtyStateChanged, so the editor is watched directly).
+            RemoveHandler e.Control.TextChanged, AddressOf EditorTextChanged
+            AddHandler e.Control.TextChanged, AddressOf EditorTextChanged
+            MyBase.OnEditingControlShowing(e)
+        End Sub
+
+        Private Sub EditorTextChanged(ByVal sender As Object, ByVal e As EventArgs)
+            If Me.IsCurrentCellInEditMode AndAlso Me.EditingControl Is sender Then RaiseEvent Dirty("Cell changed")
+        End Sub
+
+        Private _pendingCell As DataGridViewCell
+        Private _pendingValue As Object
+
+        Protected Overrides Sub OnCellValidating(ByVal e As DataGridViewCellValidatingEventArgs)
+            MyBase.OnCellValidating(e)
+            ' A handler may change the editor while validating (e.g. a pseudo-code resolved to its
+            ' account). Mono's grid stores the value it read before validating, so the editor's
+            ' value as it now stands is stored when the edit ends.
+            _pendingCell = Nothing
+            If e.Cancel OrElse Not Me.IsCurrentCellInEditMode Then Exit Sub
+            Dim editor As IDataGridViewEditingControl = TryCast(Me.EditingControl, IDataGridViewEditingControl)
+            If editor Is Nothing Then Exit Sub
+            Dim current As Object = editor.GetEditingControlFormattedValue(DataGridViewDataErrorContexts.Commit)
+            If Not Object.Equals(current, e.FormattedValue) Then
+                _pendingCell = Me.CurrentCell
+                _pendingValue = current
+            End If
+        End Sub
+
+        Protected Overrides Sub OnCellEndEdit(ByVal e As DataGridViewCellEventArgs)
+            If _pendingCell IsNot Nothing Then
+                Dim cell As DataGridViewCell = _pendingCell
+                _pendingCell = Nothing
+                cell.Value = cell.ParseFormattedValue(_pendingValue, cell.InheritedStyle, Nothing, Nothing)
+            End If
+            MyBase.OnCellEndEdit(e)
         End Sub
 
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)
