@@ -188,7 +188,7 @@ Partial Public NotInheritable Class MasterfileDataCache
         ''' Fills the combo with the matrix rows for one district, year, salary schedule and model.
         ''' Any error leaves the control's current binding in place.
         ''' </summary>
-        Public Overloads Shared Sub PopulateComboBox(ByVal dist As String, ByVal year As String, ByVal SalarySchedule As String, ByVal ModelNo As String, ByVal IncludeBlankLine As Boolean, ByVal sortMode As MasterfileSortMode, ByVal display As DisplayMode, ByRef ctl As TELTANORComboBox)
+        Public Overloads Shared Sub PopulateComboBox(ByVal dist As String, ByVal year As String, ByVal SalarySchedule As String, ByVal ModelNo As String, ByVal IncludeBlankLine As Boolean, Optional ByVal sortMode As MasterfileSortMode = MasterfileSortMode.ByCode, Optional ByVal display As DisplayMode = DisplayMode.CodeFirst, Optional ByRef ctl As TELTANORComboBox = Nothing)
             ' With no district or year, the control is left exactly as it was.
             If String.IsNullOrEmpty(dist) Then Exit Sub
             If String.IsNullOrEmpty(year) Then Exit Sub
@@ -362,7 +362,7 @@ Partial Public NotInheritable Class MasterfileDataCache
         ''' Fills the combo with the range definitions for one district, year, salary schedule and
         ''' model. Any error leaves the control's current binding in place.
         ''' </summary>
-        Public Overloads Shared Sub PopulateComboBox(ByVal dist As String, ByVal year As String, ByVal SalarySchedule As String, ByVal ModelNo As String, ByVal IncludeBlankLine As Boolean, ByVal sortMode As MasterfileSortMode, ByVal display As DisplayMode, ByRef ctl As TELTANORComboBox)
+        Public Overloads Shared Sub PopulateComboBox(ByVal dist As String, ByVal year As String, ByVal SalarySchedule As String, ByVal ModelNo As String, ByVal IncludeBlankLine As Boolean, Optional ByVal sortMode As MasterfileSortMode = MasterfileSortMode.ByCode, Optional ByVal display As DisplayMode = DisplayMode.CodeFirst, Optional ByRef ctl As TELTANORComboBox = Nothing)
             If String.IsNullOrEmpty(dist) Then Exit Sub
             If String.IsNullOrEmpty(year) Then Exit Sub
             Try

@@ -10,11 +10,17 @@ Partial Public NotInheritable Class MasterfileDataCache
     Public Enum DisplayMode
         CodeFirst
         NameFirst
+        Code = CodeFirst
+        Description = NameFirst
+        PKOnly = CodeFirst
     End Enum
 
     Public Enum MasterfileSortMode
         ByCode
         ByName
+        Key = ByCode
+        Description = ByName
+        ByPK = ByCode
     End Enum
 
     Public Enum MasterfileType

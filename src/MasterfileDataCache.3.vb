@@ -5,7 +5,7 @@ Partial Public NotInheritable Class MasterfileDataCache
         ''' <summary>
         ''' retrieves a datatbale containing the masterfile code and description
         ''' </summary>
-        Public Shared Function GetAll(ByVal sortMode As MasterfileSortMode) As DataTable
+        Public Shadows Shared Function GetAll(ByVal sortMode As MasterfileSortMode) As DataTable
             Dim dt As DataTable = Nothing
             Try
                 Dim sKey As String = MasterfileDataCache.GetAllKey()

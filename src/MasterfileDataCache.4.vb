@@ -606,7 +606,7 @@ Partial Public NotInheritable Class MasterfileDataCache
         ''' <summary>
         ''' Defaults to code order.
         ''' </summary>
-        Public Shared Function GetAll() As DataTable
+        Public Overloads Shared Function GetAll() As DataTable
             Return GetAll(MasterfileSortMode.ByCode)
         End Function
 

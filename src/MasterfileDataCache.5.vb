@@ -162,7 +162,7 @@ Partial Public NotInheritable Class MasterfileDataCache
             PopulateComboBox(GetLogonDist(), GetLogonFY(), IncludeBlankLine, sortMode, displayStyle, ctl)
         End Sub
 
-        Public Overloads Shared Sub PopulateComboBox(ByVal dist As String, ByVal year As String, ByVal IncludeBlankLine As Boolean, ByVal sortMode As MasterfileSortMode, ByVal display As DisplayMode, ByRef ctl As TELTANORComboBox)
+        Public Overloads Shared Sub PopulateComboBox(ByVal dist As String, ByVal year As String, ByVal IncludeBlankLine As Boolean, Optional ByVal sortMode As MasterfileSortMode = MasterfileSortMode.ByCode, Optional ByVal display As DisplayMode = DisplayMode.CodeFirst, Optional ByRef ctl As TELTANORComboBox = Nothing)
             ' No zero-code row is added through this overload.
             PopulateComboBox(dist, year, IncludeBlankLine, False, sortMode, display, ctl)
         End Sub

@@ -792,11 +792,11 @@ Again:
     End Sub
 
     Private Sub RegisterEventDelegates()
-        AddHandler GLSSCB.StartProgress, AddressOf StartProgressInStatusBar
+        AddHandler GLSCB.StartProgress, AddressOf StartProgressInStatusBar
     End Sub
 
     Private Sub UpdateProgressinStatusBar(ByVal sender As Object, ByVal progress As Integer, ByVal MSG As String)
-        AddHandler GLSSCB.CloseProgress, AddressOf CloseProgressInStatusBar
+        AddHandler GLSCB.CloseProgress, AddressOf CloseProgressInStatusBar
         ssManager.setProgress(progress)
     End Sub
 
@@ -805,14 +805,14 @@ Again:
     ''' start and a close. A second StartProgress is ignored until CloseProgress re-attaches it.
     ''' </summary>
     Private Sub StartProgressInStatusBar(ByVal sender As Object)
-        RemoveHandler GLSSCB.StartProgress, AddressOf StartProgressInStatusBar
-        AddHandler GLSSCB.Progress, AddressOf UpdateProgressinStatusBar
+        RemoveHandler GLSCB.StartProgress, AddressOf StartProgressInStatusBar
+        AddHandler GLSCB.Progress, AddressOf UpdateProgressinStatusBar
         ssManager.ProgressbarPanel.Visible = True
     End Sub
 
     Private Sub CloseProgressInStatusBar(ByVal sender As Object)
-        RemoveHandler GLSSCB.Progress, AddressOf UpdateProgressinStatusBar
-        AddHandler GLSSCB.StartProgress, AddressOf StartProgressInStatusBar
+        RemoveHandler GLSCB.Progress, AddressOf UpdateProgressinStatusBar
+        AddHandler GLSCB.StartProgress, AddressOf StartProgressInStatusBar
         ssManager.ProgressbarPanel.Visible = False
     End Sub
 

@@ -257,7 +257,7 @@ Partial Public Class frmReqNewPosition
         ' Each navigation command is first reset to disabled, then enabled only outside Query mode
         ' when the parent reports that move as available.
         If Mode <> DATA_FORM_MODE.Query Then
-            If _Parent.FirstButtonEnabled Then
+            If DirectCast(_Parent, uctReqNewPosition).FirstButtonEnabled Then
                 mnuFirst.Enabled = True
                 tsbFirst.Enabled = True
             End If
@@ -266,7 +266,7 @@ Partial Public Class frmReqNewPosition
         mnuPrevious.Enabled = False
         tsbPrevious.Enabled = False
         If Mode <> DATA_FORM_MODE.Query Then
-            If _Parent.PreviousButtonEnabled Then
+            If DirectCast(_Parent, uctReqNewPosition).PreviousButtonEnabled Then
                 mnuPrevious.Enabled = True
                 tsbPrevious.Enabled = True
             End If
@@ -275,7 +275,7 @@ Partial Public Class frmReqNewPosition
         mnuNext.Enabled = False
         tsbNext.Enabled = False
         If Mode <> DATA_FORM_MODE.Query Then
-            If _Parent.NextButtonEnabled Then
+            If DirectCast(_Parent, uctReqNewPosition).NextButtonEnabled Then
                 mnuNext.Enabled = True
                 tsbNext.Enabled = True
             End If
@@ -284,7 +284,7 @@ Partial Public Class frmReqNewPosition
         mnuLast.Enabled = False
         tsbLast.Enabled = False
         If Mode <> DATA_FORM_MODE.Query Then
-            If _Parent.LastButtonEnabled Then
+            If DirectCast(_Parent, uctReqNewPosition).LastButtonEnabled Then
                 mnuLast.Enabled = True
                 tsbLast.Enabled = True
             End If

@@ -1,15 +1,15 @@
-Imports QSSSystem
-Imports QSSSystem.ConstantsAndStructures
-Imports QSSSystem.ConstantsAndStructures.QSSEnumerations
-Imports QSSSystem.QSSNetBase
+Imports TELTANORSystem
+Imports TELTANORSystem.ConstantsAndStructures
+Imports TELTANORSystem.ConstantsAndStructures.TELTANOREnumerations
+Imports TELTANORSystem.TELTANORNetBase
 Imports System.ComponentModel
-Imports QSSSystem.GUI.Controls
-Imports QSSSystem.QSSNetTransactions
-Imports QSSSystem.GUI.Reports
-Imports QSSNetRestClients.DTO
-Imports QSSNetRestClients.DTO.HRSPay
-Imports QSSNetRestClients.RestClients
-Imports QSSSystem.QSSNetDatabases
+Imports TELTANORSystem.GUI.Controls
+Imports TELTANORSystem.TELTANORNetTransactions
+Imports TELTANORSystem.GUI.Reports
+Imports TELTANORNetRestClients.DTO
+Imports TELTANORNetRestClients.DTO.HRSPay
+Imports TELTANORNetRestClients.RestClients
+Imports TELTANORSystem.TELTANORNetDatabases
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class frmReqNewPosition
   Inherits System.Windows.Forms.Form
@@ -17,16 +17,16 @@ Partial Public Class frmReqNewPosition
   'Required by the Windows Form Designer
   Private components As System.ComponentModel.IContainer
 
-  Friend WithEvents QssLabel23 As QSSSystem.GUI.Controls.QSSLabel
-  Friend WithEvents QssLabel1 As QSSSystem.GUI.Controls.QSSLabel
-  Friend WithEvents QssLabel18 As QSSSystem.GUI.Controls.QSSLabel
-  Friend WithEvents QssLabel19 As QSSSystem.GUI.Controls.QSSLabel
-  Friend WithEvents QssLabel20 As QSSSystem.GUI.Controls.QSSLabel
-  Friend WithEvents QssLabel2 As QSSSystem.GUI.Controls.QSSLabel
-  Friend WithEvents QssLabel32 As QSSSystem.GUI.Controls.QSSLabel
-  Friend WithEvents QssLabel3 As QSSSystem.GUI.Controls.QSSLabel
-  Friend WithEvents txtReqNumber As QSSSystem.GUI.Controls.QSSTextBox
-  Friend WithEvents QssLabel4 As QSSSystem.GUI.Controls.QSSLabel
+  Friend WithEvents QssLabel23 As TELTANORSystem.GUI.Controls.TELTANORLabel
+  Friend WithEvents QssLabel1 As TELTANORSystem.GUI.Controls.TELTANORLabel
+  Friend WithEvents QssLabel18 As TELTANORSystem.GUI.Controls.TELTANORLabel
+  Friend WithEvents QssLabel19 As TELTANORSystem.GUI.Controls.TELTANORLabel
+  Friend WithEvents QssLabel20 As TELTANORSystem.GUI.Controls.TELTANORLabel
+  Friend WithEvents QssLabel2 As TELTANORSystem.GUI.Controls.TELTANORLabel
+  Friend WithEvents QssLabel32 As TELTANORSystem.GUI.Controls.TELTANORLabel
+  Friend WithEvents QssLabel3 As TELTANORSystem.GUI.Controls.TELTANORLabel
+  Friend WithEvents txtReqNumber As TELTANORSystem.GUI.Controls.TELTANORTextBox
+  Friend WithEvents QssLabel4 As TELTANORSystem.GUI.Controls.TELTANORLabel
   Friend WithEvents ToolStripSeparator5 As ToolStripSeparator
   Friend WithEvents tsbFirst As ToolStripButton
   Friend WithEvents tsbPrevious As ToolStripButton
@@ -40,13 +40,13 @@ Partial Public Class frmReqNewPosition
   Friend WithEvents tsbSaveAndSubmit As ToolStripButton
   Friend WithEvents mnuSaveAndSubmit As ToolStripMenuItem
   Friend WithEvents Label12 As Label
-  Friend WithEvents cboJobCode As QSSSystem.GUI.Controls.QSSComboBox
+  Friend WithEvents cboJobCode As TELTANORSystem.GUI.Controls.TELTANORComboBox
   Friend WithEvents tsbCopy As ToolStripButton
   Friend WithEvents mnuCopy As ToolStripMenuItem
-  Friend WithEvents cboJobCategory As QSSSystem.GUI.Controls.QSSComboBox
+  Friend WithEvents cboJobCategory As TELTANORSystem.GUI.Controls.TELTANORComboBox
   Friend WithEvents Label13 As Label
-  Friend WithEvents QssLabel5 As QSSSystem.GUI.Controls.QSSLabel
-  Friend WithEvents txtDaysWeek As QSSSystem.GUI.Controls.QSSMoneyTextBoxControl
+  Friend WithEvents QssLabel5 As TELTANORSystem.GUI.Controls.TELTANORLabel
+  Friend WithEvents txtDaysWeek As TELTANORSystem.GUI.Controls.TELTANORMoneyTextBoxControl
   Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
   Friend WithEvents tsbSortByCode As ToolStripButton
   Friend WithEvents tsbSortByDesc As ToolStripButton
@@ -54,7 +54,7 @@ Partial Public Class frmReqNewPosition
   Friend WithEvents mnuSortByCode As ToolStripMenuItem
   Friend WithEvents mnuSortByDesc As ToolStripMenuItem
   Friend WithEvents tsbAttachments As ToolStripButton
-  Friend WithEvents cboSupPosition As QSSSystem.GUI.Controls.QSSComboBox
+  Friend WithEvents cboSupPosition As TELTANORSystem.GUI.Controls.TELTANORComboBox
   Friend WithEvents Label14 As Label
 
   ''' <summary>
@@ -70,7 +70,7 @@ Partial Public Class frmReqNewPosition
   ''' </summary>
   Private _IsDirty As Boolean
   Private _LN As LinkNode
-  Private _SSManager As QSSStatusStripManager
+  Private _SSManager As TELTANORStatusStripManager
   Private _InitialLoad As Boolean
   ''' <summary>
   ''' These tables are Nothing until filled, so code that binds or reads them must not run before
@@ -80,7 +80,7 @@ Partial Public Class frmReqNewPosition
   Private _dtYear As DataTable
   Private _dtPosition As DataTable
   Private _dtGroups As DataTable
-  Private _MySocket As QSSSocketProxy
+  Private _MySocket As TELTANORSocketProxy
   Private _DBErrorMessage As String
   Private _DBErrorSuccess As Boolean
   Private _NumOfRecsReturned As Integer

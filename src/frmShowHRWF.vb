@@ -1,12 +1,12 @@
 Imports TELTANORSystem.Windows.Forms
-Imports TELTANORSystem.QSSNETBase
+Imports TELTANORSystem.TELTANORNetBase
 Imports TELTANORSystem.ConstantsAndStructures
 Imports TELTANORSystem.GUI.Controls
 Imports TELTANORSystem.GUI.Controls.TELTANORCheckBox
 Imports TELTANORSystem.WCFServices.Wrappers
 Imports TELTANORSystem
-Imports TELTANORSystem.QSSNETBase.TELTANORGlobal
-Imports TELTANORSystem.QSSNETBase.SaveCustomSettings
+Imports TELTANORSystem.TELTANORNetBase.TELTANORGlobal
+Imports TELTANORSystem.TELTANORNetBase.SaveCustomSettings
 Imports TELTANORNetRestClients.DTO.HRSPay
 Imports TELTANORNetRestClients
 

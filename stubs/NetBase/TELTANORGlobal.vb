@@ -1,0 +1,82 @@
+' Stand-in for the maker's framework globals: icons (blank placeholders), the status log and its
+' window, the about box, the user data folder, the module write access and the form status text.
+Imports System.IO
+Imports System.Windows.Forms
+
+Namespace TELTANORSystem.TELTANORNetBase
+    Public Enum TELTANORStatusCategoryEnum
+        Performance = 5
+    End Enum
+
+    Public Enum TELTANORStatusType
+        CacheManagerProcessEvents = 6
+    End Enum
+
+    Public Module TELTANORGlobal
+        Private _pathDataQCCUser As String
+        Private ReadOnly _statusLog As New List(Of String)
+
+        ''' <summary>Write access of the signed-on user to the module, set by the security call.</summary>
+        Public Property GlobalWriteAccess As Boolean
+
+        ''' <summary>The user data folder (MasterFiles and temp beneath it).</summary>
+        Public Property TELTANORPathDataQCCUser As String
+            Get
+                If String.IsNullOrEmpty(_pathDataQCCUser) Then
+                    _pathDataQCCUser = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UserData")
+                End If
+                Directory.CreateDirectory(Path.Combine(_pathDataQCCUser, "MasterFiles"))
+                Directory.CreateDirectory(Path.Combine(_pathDataQCCUser, "temp"))
+                Return _pathDataQCCUser
+            End Get
+            Set(value As String)
+                _pathDataQCCUser = value
+            End Set
+        End Property
+
+        ''' <summary>The status log lines, oldest first.</summary>
+        Public ReadOnly Property StatusLog As List(Of String)
+            Get
+                Return _statusLog
+            End Get
+        End Property
+
+        ''' <summary>A blank placeholder icon: the framework's icon art is not here.</summary>
+        Public Function GetTELTANORIcon(name As String) As Icon
+            Using bmp As New Bitmap(24, 24)
+                Return Icon.FromHandle(bmp.GetHicon)
+            End Using
+        End Function
+
+        Public Sub AddStatus(category As Integer, msg As String)
+            _statusLog.Add(String.Format("{0:yyyy-MM-dd HH:mm:ss} [{1}] {2}", DateTime.Now, category, msg))
+        End Sub
+
+        ''' <summary>Hides the progress bars of the status strips.</summary>
+        Public Sub CloseProgress()
+            TELTANORStatusStripManager.HideAllProgress()
+        End Sub
+
+        ''' <summary>Shows the text in the status strip of the form.</summary>
+        Public Sub SetFormDisplayStatus(frm As Form, msg As String)
+            TELTANORStatusStripManager.setStatusMessage(frm, msg)
+        End Sub
+
+        ''' <summary>The client-server status window: the status log.</summary>
+        Public Sub ShowStatus(title As String)
+            Dim frm As New Form With {.Text = title, .Width = 700, .Height = 400, .Name = "frmShowStatus"}
+            Dim lst As New ListBox With {.Dock = DockStyle.Fill, .Name = "lstStatus"}
+            lst.Items.AddRange(_statusLog.ToArray)
+            frm.Controls.Add(lst)
+            frm.Show()
+        End Sub
+
+        ''' <summary>The about box: the program's name and version.</summary>
+        Public Sub ShowAbout()
+            Dim frm As New Form With {.Text = "About " & Application.ProductName, .Width = 360, .Height = 160, .Name = "frmAbout"}
+            frm.Controls.Add(New Label With {.Dock = DockStyle.Fill, .Name = "lblAbout", .TextAlign = ContentAlignment.MiddleCenter,
+                                             .Text = Application.ProductName & vbCrLf & "Version " & Application.ProductVersion})
+            frm.Show()
+        End Sub
+    End Module
+End Namespace
