@@ -1,9 +1,10 @@
 ' Stand-in for the maker's account class entry: TELTANORAccountClass is a WinForms TextBox for
-' a GL account class. Mask is the district's account layout (set by whoever sets the control
-' up): its letters and digits are the account's characters, anything else is a separator, e.g.
-' "99-9999-9-9999-999-9999". ClipText is the account without separators (what the GL server
-' and the stored request hold); FormattedText and Text show it laid out by the mask. In pseudo
-' mode (Ctrl+P or ToggleAccountMode) the text is a pseudo-code, kept as typed.
+' a GL account class. Mask is the district's account layout (SetUpAccountDataEntry): its
+' letters and digits are the account's characters, anything else is a separator, e.g.
+' "FD-RESC-GOAL-FUNC-OBJT" lays out "01-0000-1110-1000-1100". ClipText is the account without
+' separators (what the GL server and the stored request hold); FormattedText and Text show it
+' laid out by the mask. In pseudo mode (Ctrl+P or ToggleAccountMode) the text is a
+' pseudo-code, kept as typed.
 Namespace TELTANORSystem.GUI.Controls
     Public Class TELTANORAccountClass
         Inherits TextBox

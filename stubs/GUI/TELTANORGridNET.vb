@@ -1,12 +1,14 @@
 ' Stand-in for the maker's TELTANORGridNET: a WinForms DataGridView with the row and cell
 ' helpers the program calls (add, set and read cells, move to a row, sort, clear, remove) and
 ' OutputGrid, which writes the rows as shown to a CSV file in FileSaveLocation and tells the
-' user where it went in the form's status bar. Editable lets the user edit (editable columns)
-' by typing or F2; Dirty is raised as the user changes a cell's text. GridFont, HeaderFont
-' and RowHeight go to the grid's styles; the other designer settings are only held.
+' user where it went in the form's status text (SetFormDisplayStatus). Editable lets the user
+' edit (editable columns) by typing or F2; Dirty is raised as the user changes a cell's text.
+' GridFont, HeaderFont and RowHeight go to the grid's styles; the other designer settings are
+' only held.
 Imports System.ComponentModel
 Imports System.IO
 Imports System.Text
+Imports TELTANORSystem.TELTANORNetBase
 
 Namespace TELTANORSystem.GUI.Controls
     Public Class TELTANORGridNET
@@ -159,7 +161,7 @@ Namespace TELTANORSystem.GUI.Controls
 
         ''' <summary>Writes the visible columns of every row, as shown, to a CSV file in
         ''' FileSaveLocation (the temp folder when none is set), puts "Grid output saved to
-        ''' [file]" in the form's status bar and returns the file's path.</summary>
+        ''' [file]" in the status text of the form holding the grid and returns the file's path.</summary>
         Public Function OutputGrid() As String
             Dim folder As String = FileSaveLocation
             If String.IsNullOrEmpty(folder) OrElse folder.Trim = "" Then folder = Path.GetTempPath()
@@ -181,7 +183,7 @@ Namespace TELTANORSystem.GUI.Controls
             Next
             File.WriteAllText(fileName, sb.ToString)
 
-            ShowStatus("Grid output saved to " & fileName)
+            TELTANORGlobal.SetFormDisplayStatus(Me.FindForm(), "Grid output saved to " & fileName)
             Return fileName
         End Function
 
@@ -191,30 +193,6 @@ Namespace TELTANORSystem.GUI.Controls
                 s = """" & s.Replace("""", """""") & """"
             End If
             Return s
-        End Function
-
-        ''' <summary>Shows a message in the status bar of the form holding the grid: the
-        ''' stretching (else the first) label of its first status strip.</summary>
-        Private Sub ShowStatus(ByVal msg As String)
-            Dim strip As StatusStrip = FindStatusStrip(Me.FindForm())
-            If strip Is Nothing Then Exit Sub
-            Dim target As ToolStripStatusLabel = Nothing
-            For Each item As ToolStripItem In strip.Items
-                Dim lbl As ToolStripStatusLabel = TryCast(item, ToolStripStatusLabel)
-                If lbl Is Nothing Then Continue For
-                If target Is Nothing OrElse (lbl.Spring AndAlso Not target.Spring) Then target = lbl
-            Next
-            If target IsNot Nothing Then target.Text = msg
-        End Sub
-
-        Private Shared Function FindStatusStrip(ByVal parent As Control) As StatusStrip
-            If parent Is Nothing Then Return Nothing
-            For Each c As Control In parent.Controls
-                If TypeOf c Is StatusStrip Then Return DirectCast(c, StatusStrip)
-                Dim inner As StatusStrip = FindStatusStrip(c)
-                If inner IsNot Nothing Then Return inner
-            Next
-            Return Nothing
         End Function
 
         Protected Overrides Sub OnEditingControlShowing(ByVal e As DataGridViewEditingControlShowingEventArgs)
