@@ -316,7 +316,7 @@ Public Class frmShowHRWF
         QSSXDSProxy.UpdateSettings()
 
         'save form sizing and location
-        SaveFormSettings(Me, "")
+        SaveCustomSettings.SaveFormSettings(Me, "")
 
     End Sub
 
@@ -351,7 +351,7 @@ Public Class frmShowHRWF
         End Try
 
         'New code for screen sizing
-        LoadFormSettings(Me, 970, 601, "")
+        SaveCustomSettings.LoadFormSettings(Me, 970, 601, "")
 
     End Sub
 

@@ -16,6 +16,13 @@ Public Module modGlobal
         Return value.ToString("yyyyMMdd")
     End Function
 
+    ''' <summary>The date of a "yyyyMMdd" text; the zero date when the text holds none.</summary>
+    Public Function getDateFromCCYYMMDDString(value As String) As Date
+        Dim result As Date
+        If Date.TryParseExact(value, "yyyyMMdd", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, result) Then Return result
+        Return TELTANORSystem.GUI.Controls.TELTANORDateTimePicker.ZERO_DATE
+    End Function
+
     ''' <summary>A date left at the date pickers' zero date (or never set) holds no date.</summary>
     Public Function isZeroDate(value As Date) As Boolean
         Return value = Date.MinValue OrElse value = TELTANORSystem.GUI.Controls.TELTANORDateTimePicker.ZERO_DATE

@@ -1,5 +1,6 @@
 ' Stand-in for the maker's framework globals: icons (blank placeholders), the status log and its
-' window, the about box, the user data folder, the module write access and the form status text.
+' window, the about box, the user data folder, the module write access, the form status text,
+' clearing a form's entry controls and splitting fixed-width record text.
 Imports System.IO
 Imports System.Windows.Forms
 
@@ -61,6 +62,41 @@ Namespace TELTANORSystem.TELTANORNetBase
         Public Sub SetFormDisplayStatus(frm As Form, msg As String)
             TELTANORStatusStripManager.setStatusMessage(frm, msg)
         End Sub
+
+        Public Sub ClearForm(frm As Form)
+            ClearControl(frm)
+        End Sub
+
+        ''' <summary>
+        ''' Blanks the entry controls inside the control: text boxes, unbound combo boxes' choice,
+        ''' check boxes, date pickers (to their zero date); bound lists stay.
+        ''' </summary>
+        Public Sub ClearControl(ctl As Control)
+            For Each child As Control In ctl.Controls
+                If TypeOf child Is GUI.Controls.TELTANORDateTimePicker2 Then
+                    DirectCast(child, GUI.Controls.TELTANORDateTimePicker2).DateOnScreen = GUI.Controls.TELTANORDateTimePicker.ZERO_DATE
+                ElseIf TypeOf child Is TextBoxBase Then
+                    child.Text = ""
+                ElseIf TypeOf child Is CheckBox Then
+                    DirectCast(child, CheckBox).Checked = False
+                ElseIf TypeOf child Is ComboBox AndAlso DirectCast(child, ComboBox).DataSource Is Nothing Then
+                    DirectCast(child, ComboBox).SelectedIndex = -1
+                Else
+                    ClearControl(child)
+                End If
+            Next
+        End Sub
+
+        ''' <summary>The text cut into records of the size (the last one may be shorter).</summary>
+        Public Function SplitStringIntoFixedSizeStringArray(text As String, size As Integer) As String()
+            If String.IsNullOrEmpty(text) OrElse size <= 0 Then Return Nothing
+            Return Enumerable.Range(0, (text.Length + size - 1) \ size).Select(Function(i) text.Substring(i * size, Math.Min(size, text.Length - i * size))).ToArray
+        End Function
+
+        ''' <summary>The records of every text, in order.</summary>
+        Public Function SplitRecords(texts() As String, size As Integer) As String()
+            Return texts.SelectMany(Function(t) If(SplitStringIntoFixedSizeStringArray(t, size), New String() {})).ToArray
+        End Function
 
         ''' <summary>The client-server status window: the status log.</summary>
         Public Sub ShowStatus(title As String)
