@@ -72,14 +72,10 @@ Partial Public Class frmReqNewPosition
   Private _LN As LinkNode
   Private _SSManager As TELTANORStatusStripManager
   Private _InitialLoad As Boolean
-  ''' <summary>
-  ''' These tables are Nothing until filled, so code that binds or reads them must not run before
-  ''' they are assigned.
-  ''' </summary>
-  Private _dtTransType As DataTable
-  Private _dtYear As DataTable
-  Private _dtPosition As DataTable
-  Private _dtGroups As DataTable
+  Private _dtTransType As New DataTable
+  Private _dtYear As New DataTable
+  Private _dtPosition As New DataTable
+  Private _dtGroups As New DataTable
   Private _MySocket As TELTANORSocketProxy
   Private _DBErrorMessage As String
   Private _DBErrorSuccess As Boolean
