@@ -178,6 +178,7 @@ Partial Public Class frmReqNewPosition
     End Sub
     Private Sub grdMain_Dirty(ByVal Reason As String) Handles grdMain.Dirty
         Try
+            _IsDirty = True
             Select Case grdMain.GetCurrentColumn()
                 Case 3
                 Case 1

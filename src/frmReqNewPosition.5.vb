@@ -236,7 +236,7 @@ Partial Public Class frmReqNewPosition
         Try
             Dim i As Integer = 0
             Dim lNewItemNo As Integer = 0
-            For Each m_Row As DataRow In _Account_DataTable.Rows
+            For Each m_Row As DataRow In _Account_DataTable.Rows.Cast(Of DataRow).ToList
                 If i = RowToDelete Then
                     m_Row.Delete()
                 Else

@@ -176,6 +176,7 @@ Partial Public Class frmReqNewPosition
         Try
             For Each fld As TELTANORNetRestClients.DTO.HRSPay.HrwfAppDataDto In _CurrentRecord.HrwfAppData
                 If fld.FieldName.Trim = "$POSTYPE" Then Continue For
+                If {"$POSJOBCODE", "$POSJOBCAT", "$POSSUPPOSNO", "$POISDAYSWK"}.Contains(fld.FieldName.Trim) Then Continue For
                 If fld.FieldName.Trim = "$POSRQSTBY" Then Continue For
                 If fld.FieldName.Trim = "$POSTITLE" Then Continue For
                 If fld.FieldName.Trim = "$POSDESC" Then Continue For
