@@ -793,10 +793,10 @@ Again:
 
     Private Sub RegisterEventDelegates()
         AddHandler GLSCB.StartProgress, AddressOf StartProgressInStatusBar
+        AddHandler GLSCB.CloseProgress, AddressOf CloseProgressInStatusBar
     End Sub
 
     Private Sub UpdateProgressinStatusBar(ByVal sender As Object, ByVal progress As Integer, ByVal MSG As String)
-        AddHandler GLSCB.CloseProgress, AddressOf CloseProgressInStatusBar
         ssManager.setProgress(progress)
     End Sub
 

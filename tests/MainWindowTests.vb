@@ -43,6 +43,7 @@ Public Class MainWindowTests
         TestApp.Run(Sub()
                         Assert.False(Application.OpenForms.OfType(Of frmWait).Any(Function(w) w.Visible))
                         Assert.Equal("HR Requisitions - 01 - Pelvotor Unified School Dist - TELTANOR/OASIS", frm.Text)
+                        Assert.Equal("", frm.Controls.OfType(Of StatusStrip).Single.Items(0).Text)
                         Dim tree As List(Of String) = NodeTexts(frm.treeAP.Nodes)
                         ' Groups on three levels, all expanded; the omitted entry and the group
                         ' left empty by it are not there; an X entry carries the locked image.
@@ -148,6 +149,24 @@ Public Class MainWindowTests
                         Assert.StartsWith("About ", about.Text)
                         Assert.Contains(vbCrLf & "Version ", about.Controls("lblAbout").Text)
                         about.Close()
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheProgressBarShowsWhileAGLRequestRunsAndRepeatedRequestsStayQuick()
+        Dim frm As frmMain = TestApp.Start()
+        TestApp.Run(Sub()
+                        Dim strip As StatusStrip = frm.Controls.OfType(Of StatusStrip).Single
+                        Dim bar As ToolStripProgressBar = strip.Items.OfType(Of ToolStripProgressBar).Single
+                        Dim shown As Boolean = False
+                        AddHandler EntryPoint.GLSCB.Progress, Sub() shown = bar.Visible
+                        Dim watch As Stopwatch = Stopwatch.StartNew
+                        For i As Integer = 1 To 20
+                            Assert.Equal("010000111010001100", GlobalServerCalls.GetResolvedAcctClassFromPseudoCode("01", "2026", "TCHREG"))
+                        Next
+                        Assert.True(watch.ElapsedMilliseconds < 5000, watch.ElapsedMilliseconds & " ms")
+                        Assert.True(shown)
+                        Assert.False(bar.Visible)
                     End Sub)
     End Sub
 
