@@ -42,9 +42,10 @@ Namespace TELTANORSystem.TELTANORNetBase
             End Get
         End Property
 
-        ''' <summary>A blank placeholder icon: the framework's icon art is not here.</summary>
+        ''' <summary>A blank placeholder icon (an empty frame): the framework's icon art is not here.</summary>
         Public Function GetTELTANORIcon(name As String) As Icon
-            Using bmp As New Bitmap(24, 24)
+            Using bmp As New Bitmap(24, 24), g As Graphics = Graphics.FromImage(bmp)
+                g.DrawRectangle(Pens.Gray, 2, 2, 19, 19)
                 Return Icon.FromHandle(bmp.GetHicon)
             End Using
         End Function
