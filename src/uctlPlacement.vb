@@ -253,7 +253,7 @@ Public Class uctlPlacement
         Set(ByVal value As String)
             Try
                 If EditMode = EditModes.Edit Then
-                    cboPlacementRange.SelectedValue = value
+                    cboPlacementRange.SelectedValue = If(value = "", value, value.PadRight(4, " "c)) ' list codes are 4 wide; stored ranges come back trimmed
                 Else
                     cboPlacementRange.Text = value
                 End If
