@@ -27,6 +27,8 @@ Public Module EntryPoint
 
     ''' <summary>Every start step up to the main window, which it creates.</summary>
     Friend Sub Start(args() As String)
+        RemoveHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf ResolveWpf
+        AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf ResolveWpf
         TELTANORClass.TELTANOROpenQCC()
         CmdLineDictionary.Clear()
         For Each arg As String In args
@@ -48,4 +50,10 @@ Public Module EntryPoint
         AddHandler MainForm.FormClosing, Sub() MasterfileDataCache.StoreCache()
         TELTANORClass.Terminator = MainForm
     End Sub
+
+    ''' <summary>WPF is not on this runtime: its ComboBox, named by uncalled overloads, comes from the stand-ins.</summary>
+    Private Function ResolveWpf(sender As Object, e As ResolveEventArgs) As Reflection.Assembly
+        If New Reflection.AssemblyName(e.Name).Name = "PresentationFramework" Then Return GetType(TELTANORClass).Assembly
+        Return Nothing
+    End Function
 End Module
