@@ -392,7 +392,7 @@ Partial Public NotInheritable Class MasterfileDataCache
 
         End Sub
 
-        Public Shared Sub ClearMasterfiles(ByVal year As String)
+        Public Overloads Shared Sub ClearMasterfiles(ByVal year As String)
 
             If String.IsNullOrEmpty(year) Then
 

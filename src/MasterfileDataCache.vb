@@ -179,7 +179,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                         Dim constr As ConstructorInfo = myTP.GetConstructor(System.Type.EmptyTypes)
                         Dim myObj As Object = constr.Invoke(New Object() {})
                         Dim dt As Object = CallByName(myObj, "DateTimeStamp", CallType.Get)
-                        If IsNothing(dt) Then Continue For
+                        If String.IsNullOrEmpty(dt) Then Continue For
                         'NOTE - We do not issue any calls for records that are not 
                         '       in our initial Load
                         'Get the record from the Masterfile Master
