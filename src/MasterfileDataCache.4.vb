@@ -112,7 +112,6 @@ Partial Public NotInheritable Class MasterfileDataCache
 
             End Try
         End Sub
-#If False Then ' WPF overloads (no caller): Mono has no WPF, and a generic class whose signatures name WPF types fails to load there
         Public Shared Sub PopulateComboBox(ByVal IncludeBlankLine As Boolean, ByVal sortMode As MasterfileSortMode, ByVal display As DisplayMode, ByRef ctl As System.Windows.Controls.ComboBox)
             ' Uses the logon district, no "no code" entry.
             MasterfileDataCache.DistrictDrivenMasterfileBaseClass(Of T, K).PopulateComboBox(GetLogonDist, IncludeBlankLine, sortMode, display, ctl)
@@ -212,7 +211,6 @@ Partial Public NotInheritable Class MasterfileDataCache
 
             End Try
         End Sub
-#End If
 
         'Populates the drop-down list with all the items for that district.
         Public Shared Sub PopulateComboBoxCustomDesc(ByVal IncludeBlankLine As Boolean, ByVal sortMode As MasterfileSortMode, ByVal display As DisplayMode, ByRef ctl As TELTANORSystem.GUI.Controls.TELTANORComboBox, ByVal customDescField As String)
@@ -354,7 +352,6 @@ Partial Public NotInheritable Class MasterfileDataCache
             End Try
         End Sub
 
-#If False Then ' WPF overloads (no caller): Mono has no WPF, and a generic class whose signatures name WPF types fails to load there
         'Populates the drop-down list with all the items for that district.
         Public Shared Sub PopulateComboBoxCustomDesc(ByVal IncludeBlankLine As Boolean, ByVal sortMode As MasterfileSortMode, ByVal display As DisplayMode, ByRef ctl As System.Windows.Controls.ComboBox, ByVal customDescField As String)
             ' Uses the logon district and passes the custom description expression through.
@@ -480,7 +477,6 @@ Partial Public NotInheritable Class MasterfileDataCache
 
             End Try
         End Sub
-#End If
 
 #End Region
 
