@@ -98,7 +98,7 @@ Friend Module TestApp
         ui.IsBackground = True
         ui.Start()
         _ready.WaitOne()
-        ResetData()
+        If DataFolder Is Nothing Then ResetData()
     End Sub
 
     Private Sub AnswerModalWindows(sender As Object, e As EventArgs)

@@ -9,7 +9,9 @@ Namespace TELTANORSystem.TELTANORNetBase
         Public Shared Function PrintForm(frm As Form, b1 As Boolean, b2 As Boolean) As String
             Dim fileName As String = Path.Combine(TELTANORGlobal.TELTANORPathDataQCCUser, "temp", frm.Name & "_" & DateTime.Now.ToString("yyyyMMddHHmmssfff") & ".png")
             Using bmp As New Bitmap(Math.Max(1, frm.Width), Math.Max(1, frm.Height))
-                frm.DrawToBitmap(bmp, New Rectangle(0, 0, bmp.Width, bmp.Height))
+                Using g As Graphics = Graphics.FromImage(bmp)
+                    g.CopyFromScreen(frm.Location, Point.Empty, bmp.Size)
+                End Using
                 bmp.Save(fileName, Imaging.ImageFormat.Png)
             End Using
             TELTANORGlobal.SetFormDisplayStatus(frm, "Printed to " & fileName)
