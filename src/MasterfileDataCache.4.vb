@@ -485,7 +485,7 @@ Partial Public NotInheritable Class MasterfileDataCache
         ''' every district. A given district drops only its own table, which is reloaded on next
         ''' use.
         ''' </summary>
-        Public Shared Sub ClearMasterfiles(dist As String)
+        Public Overloads Shared Sub ClearMasterfiles(dist As String)
             If String.IsNullOrEmpty(dist) Then
                 _mySingleton._internalDS = New DataSet
                 Exit Sub
