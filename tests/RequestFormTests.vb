@@ -13,10 +13,9 @@ Public Class RequestFormTests
     ' ---- helpers ---------------------------------------------------------------------------
 
     ''' <summary>
-    ''' The panel opens the request form (and the form its position picker) with ShowDialog, and
-    ''' TestApp's timer answers every visible modal window. Its handler is wrapped once so that it
-    ''' does not see these two forms as modal: a test works in them and closes them through their
-    ''' own commands, while the message boxes they show are still answered.
+    ''' The request form and the position picker are shown with ShowDialog, and TestApp's timer
+    ''' answers every visible modal window: its handler is wrapped once so that it does not see
+    ''' these two forms as modal (tests work in them; their message boxes are still answered).
     ''' </summary>
     Private Shared _answerWrapped As Boolean
 
@@ -162,7 +161,7 @@ Public Class RequestFormTests
         Dim req = OpenRequest(frm, frm.tsbInspect, 1)
         Assert.Equal("000000002" & Request2, Fields(req))
         Assert.Equal(Request2Lines, AccountLines(req))
-        Assert.Equal("FD-RESC-GOAL-FUNC-OBJT", TestApp.Run(Function() req.grdMain.Columns(3).HeaderText))
+        Assert.Equal("FD-RESC-GOAL-FUNC-OBJT 02B02", TestApp.Run(Function() req.grdMain.Columns(3).HeaderText & " " & req.Placement1.SalarySchedule & req.Placement1.Range.Trim & req.Placement1.Step))
         Assert.True(TestApp.Run(Function() req.tsbSaveAndSubmit.Enabled))
         CloseAll()
     End Sub
