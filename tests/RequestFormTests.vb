@@ -12,38 +12,6 @@ Public Class RequestFormTests
 
     ' ---- helpers ---------------------------------------------------------------------------
 
-    ''' <summary>
-    ''' The request form and the position picker are shown with ShowDialog, and TestApp's timer
-    ''' answers every visible modal window: its handler is wrapped once so that it does not see
-    ''' these two forms as modal (tests work in them; their message boxes are still answered).
-    ''' </summary>
-    Private Shared _answerWrapped As Boolean
-
-    Private Shared Sub KeepFormsOpen()
-        If _answerWrapped Then Exit Sub
-        Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
-        Dim modal As FieldInfo = GetType(Form).GetField("is_modal", flags)
-        Dim x11 As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11")
-        Dim queues = CType(x11.GetField("MessageQueues", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), Hashtable)
-        For Each queue As Object In queues.Values
-            For Each t As Windows.Forms.Timer In CType(queue.GetType.GetField("timer_list", flags).GetValue(queue), ArrayList)
-                Dim answer = CType(GetType(Windows.Forms.Timer).GetField("Tick", flags).GetValue(t), EventHandler)
-                If answer Is Nothing OrElse answer.Method.Name <> "AnswerModalWindows" Then Continue For
-                RemoveHandler t.Tick, answer
-                AddHandler t.Tick, Sub(sender, e)
-                                       Dim held = Application.OpenForms.Cast(Of Form).Where(Function(f) (TypeOf f Is frmReqNewPosition OrElse TypeOf f Is frmGetPosition) AndAlso f.Modal).ToList
-                                       held.ForEach(Sub(f) modal.SetValue(f, False))
-                                       Try
-                                           answer(sender, e)
-                                       Finally
-                                           held.ForEach(Sub(f) modal.SetValue(f, True))
-                                       End Try
-                                   End Sub
-                _answerWrapped = True
-            Next
-        Next
-    End Sub
-
     ''' <summary>Fresh seed data, the program started, HR01 opened from the tree and all requests retrieved.</summary>
     Private Shared Function OpenPanel(Optional prepare As Action = Nothing) As frmMain
         TestApp.Run(Sub() Application.DoEvents())
@@ -52,7 +20,9 @@ Public Class RequestFormTests
         If prepare IsNot Nothing Then prepare()
         Dim frm As frmMain = TestApp.Start()
         TestApp.Run(Sub()
-                        KeepFormsOpen()
+                        ' Shown with ShowDialog: the tests work in them.
+                        TestApp.KeepOpen.Add(GetType(frmReqNewPosition))
+                        TestApp.KeepOpen.Add(GetType(frmGetPosition))
                         Dim node As LinkNode = FindNode(frm.treeAP.Nodes)
                         frm.treeAP.SelectedNode = node
                         GetType(TreeView).GetMethod("OnNodeMouseDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).

@@ -15,6 +15,8 @@ Friend Module TestApp
     Private ReadOnly _ready As New ManualResetEvent(False)
     Public ReadOnly Property Messages As New List(Of String)
     Public ReadOnly Property Answers As New Queue(Of DialogResult)
+    ''' <summary>Modal windows of these types are left open for the test to work in.</summary>
+    Public ReadOnly Property KeepOpen As New HashSet(Of Type)
     Public Property DataFolder As String
     Public Property UserFolder As String
 
@@ -41,6 +43,7 @@ Friend Module TestApp
     ''' <summary>Starts the program afresh (new main window) with the arguments, from fresh data.</summary>
     Public Function Start(ParamArray args() As String) As frmMain
         EnsureThread()
+        KeepOpen.Clear()
         Return Run(Function()
                        EntryPoint.Start(args)
                        EntryPoint.MainForm.Show()
@@ -103,7 +106,7 @@ Friend Module TestApp
 
     Private Sub AnswerModalWindows(sender As Object, e As EventArgs)
         For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList
-            If Not frm.Modal OrElse Not frm.Visible Then Continue For
+            If Not frm.Modal OrElse Not frm.Visible OrElse KeepOpen.Contains(frm.GetType) Then Continue For
             Dim text As FieldInfo = frm.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             Messages.Add(If(text IsNot Nothing, CStr(text.GetValue(frm)), frm.Text))
             frm.DialogResult = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.Yes)
