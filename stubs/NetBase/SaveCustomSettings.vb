@@ -13,7 +13,8 @@ Namespace TELTANORSystem.TELTANORNetBase
                 frm.StartPosition = FormStartPosition.Manual
                 frm.SetBounds(CInt(parts(0)), CInt(parts(1)), CInt(parts(2)), CInt(parts(3)))
             Else
-                frm.Size = New Size(defaultWidth, defaultHeight)
+                ' The default size, or the form's own where its controls were scaled up past it.
+                frm.Size = New Size(Math.Max(defaultWidth, frm.Width), Math.Max(defaultHeight, frm.Height))
             End If
         End Sub
 
