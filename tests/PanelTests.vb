@@ -1,0 +1,184 @@
+Imports System.IO
+Imports System.Reflection
+Imports Newtonsoft.Json.Linq
+Imports System.Threading.Tasks
+Imports TELTANORSystem.ConstantsAndStructures.TELTANOREnumerations
+
+''' <summary>
+''' The request search panel (J9-J15) as the main window joins it, and the CallType=1 start (J4).
+''' Seed, district 01: 1 and 2 pending, 3 and 4 submitted; 1 and 3 certificated at location 0010,
+''' requested by MARIA LOPEZ; district 02: 1 pending, 2 submitted.
+''' </summary>
+Public Class PanelTests
+    Private Shared ReadOnly Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+
+    ''' <summary>Fresh data (changed by prepare), the program started and "New Position Requests"
+    ''' opened with the Enter key in the tree.</summary>
+    Private Shared Function OpenPanel(Optional prepare As Action = Nothing, Optional args As String() = Nothing) As frmMain
+        TestApp.ResetData()
+        If prepare IsNot Nothing Then prepare()
+        Dim frm As frmMain = TestApp.Start(If(args, New String() {}))
+        TestApp.Run(Sub()
+                        frm.treeAP.Focus()
+                        frm.treeAP.SelectedNode = frm.treeAP.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "New Position Requests")
+                        Dim enter As New KeyEventArgs(Keys.Enter)
+                        GetType(TreeView).GetMethod("OnKeyDown", Flags).Invoke(frm.treeAP, {enter})
+                        GetType(TreeView).GetMethod("OnKeyUp", Flags).Invoke(frm.treeAP, {enter})
+                    End Sub)
+        TestApp.Pump()
+        TestApp.TakeMessages()
+        Return frm
+    End Function
+
+    ''' <summary>Changes the stored requests (the test's copy of the seed).</summary>
+    Private Shared Sub EditRequests(edit As Action(Of JArray))
+        Dim file As String = Path.Combine(TestApp.DataFolder, "api", "requests.json")
+        Dim requests = JArray.Parse(IO.File.ReadAllText(file))
+        edit(requests)
+        IO.File.WriteAllText(file, requests.ToString)
+    End Sub
+
+    Private Shared Function Request(requests As JArray, dist As String, no As Integer) As JObject
+        Return requests.Cast(Of JObject).Single(Function(r) CStr(r("DiNo")) = dist AndAlso CInt(r("WfReqNo")) = no)
+    End Function
+
+    ''' <summary>The request numbers in the grid, in order.</summary>
+    Private Shared Function Grid(frm As frmMain) As String
+        Return TestApp.Run(Function() String.Join(",", frm.ctlReqNewPositionFund.grdMain.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value))))
+    End Function
+
+    ''' <summary>Every criterion at its default, then set, then Retrieve (F3); the numbers found.</summary>
+    Private Shared Function Search(frm As frmMain, criteria As Action(Of uctReqNewPosition)) As String
+        TestApp.Run(Sub()
+                        Dim ctl = frm.ctlReqNewPositionFund
+                        ctl.cboDistrict.SelectedValue = "01"
+                        ctl.cboLocation.SelectedValue = ""
+                        ctl.cboForFY.SelectedValue = ""
+                        ctl.cboSearchInfo.SelectedValue = ""
+                        ctl.cboStatus.SelectedValue = "A"
+                        For Each t In {ctl.txtWarrLow, ctl.txtWarrHigh, ctl.txtPositionTitle, ctl.txtRequestedBy, ctl.txtAuditID}
+                            t.Text = ""
+                        Next
+                        ctl.dtpStart.DateOnScreen = TELTANORSystem.GUI.Controls.TELTANORDateTimePicker.ZERO_DATE
+                        ctl.dtpEnd.DateOnScreen = TELTANORSystem.GUI.Controls.TELTANORDateTimePicker.ZERO_DATE
+                        criteria(ctl)
+                        frm.tsbView.PerformClick()
+                    End Sub)
+        Return Grid(frm)
+    End Function
+
+    ''' <summary>Stops the test's own timer (TestApp's answering of modal windows, which would close
+    ''' the request form at once) until the returned action starts it again.</summary>
+    Private Shared Function PauseAnswers() As Action
+        Dim x11 As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11")
+        Dim queues = CType(x11.GetField("MessageQueues", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), Hashtable)
+        Dim tick As FieldInfo = GetType(Windows.Forms.Timer).GetField("Tick", Flags)
+        Dim paused As New List(Of Windows.Forms.Timer)
+        For Each queue As Object In queues.Values
+            paused.AddRange(CType(queue.GetType.GetField("timer_list", Flags).GetValue(queue), ArrayList).Cast(Of Windows.Forms.Timer).Where(
+                Function(t) t.Enabled AndAlso CType(tick.GetValue(t), EventHandler).Method.DeclaringType.Assembly Is GetType(PanelTests).Assembly))
+        Next
+        paused.ForEach(Sub(t) t.Stop())
+        Return Sub() paused.ForEach(Sub(t) t.Start())
+    End Function
+
+    Private Shared Function WaitFor(Of T)(found As Func(Of T)) As T
+        For i As Integer = 1 To 300
+            Dim result As T = TestApp.Run(found)
+            If result IsNot Nothing AndAlso Not result.Equals(False) Then Return result
+            Threading.Thread.Sleep(50)
+        Next
+        Throw New TimeoutException("waited in vain: " & String.Join(",", TestApp.Messages) & " / " & String.Join(",", TestApp.Run(Function() Application.OpenForms.Cast(Of Form).Select(Function(f) f.Name & ":" & f.Visible & ":" & f.Modal & ":" & If(TypeOf f Is frmReqNewPosition, CType(f, frmReqNewPosition).txtReqNumber.Text & ":" & CStr(f.GetType.GetField("_InitialLoad", Flags).GetValue(f)) & CStr(f.GetType.GetField("_GroupsLoaded", Flags).GetValue(f)), "")).ToList)))
+    End Function
+
+    ''' <summary>Posts the command, which opens the request form, waits until the form has loaded,
+    ''' returns what check reads from it and closes it with its Close button (No to a save prompt).
+    ''' With start, the program is started with these arguments instead (its start opens the form).</summary>
+    Private Shared Function OnRequestForm(command As Action, check As Func(Of frmReqNewPosition, String), Optional start As String() = Nothing) As String
+        Dim restart As Action = TestApp.Run(Function() PauseAnswers())
+        Try
+            Dim starting As Task(Of frmMain) = Nothing
+            If start Is Nothing Then
+                TestApp.Run(Sub() EntryPoint.MainForm.BeginInvoke(command))
+            Else
+                starting = Task.Run(Function() TestApp.Start(start))
+            End If
+            Dim initialLoad As FieldInfo = GetType(frmReqNewPosition).GetField("_InitialLoad", Flags)
+            Dim req = WaitFor(Function() Application.OpenForms.OfType(Of frmReqNewPosition).FirstOrDefault(Function(x) x.Visible AndAlso Not CBool(initialLoad.GetValue(x))))
+            Dim seen As String = TestApp.Run(Function() check(req))
+            TestApp.Answers.Enqueue(DialogResult.No)
+            TestApp.Run(Sub()
+                            restart()
+                            restart = Nothing
+                            req.tsbExit.PerformClick()
+                        End Sub)
+            WaitFor(Function() Not req.Visible)
+            starting?.Wait()
+            Return seen
+        Finally
+            If restart IsNot Nothing Then TestApp.Run(restart)
+            TestApp.Answers.Clear()
+        End Try
+    End Function
+
+    Private Shared Function Shows(f As frmReqNewPosition) As String
+        Return String.Join("|", f.Mode, f.txtReqNumber.Text, f.txtPositionName.Text)
+    End Function
+
+    ''' <summary>A right click on a row of the grid, as the user picks a row for the context menu.</summary>
+    Private Shared Sub RightClickRow(frm As frmMain, row As Integer)
+        TestApp.Run(Sub()
+                        Dim g = frm.ctlReqNewPositionFund.grdMain
+                        Dim cell As Rectangle = g.GetCellDisplayRectangle(1, row, False)
+                        GetType(DataGridView).GetMethod("OnMouseDown", Flags).Invoke(g, {New MouseEventArgs(MouseButtons.Right, 1, cell.X + 5, cell.Y + 5, 0)})
+                    End Sub)
+        TestApp.Pump()
+    End Sub
+
+    <Fact>
+    Public Sub RetrieveListsThePendingRequestsAndEachCriterionNarrowsTheGrid()
+        Dim frm = OpenPanel(Sub() EditRequests(Sub(reqs)
+                                                   Request(reqs, "01", 3)("HrwfAppData").Single(Function(f) CStr(f("FieldName")) = "$POSFY")("FieldData") = "2027"
+                                                   Request(reqs, "01", 4)("HrwfAppData").Single(Function(f) CStr(f("FieldName")) = "$POSFY")("FieldData") = "2027"
+                                                   Request(reqs, "01", 2)("AuditId") = "HRMGR"
+                                                   Request(reqs, "01", 4)("AuditId") = "HRMGR"
+                                               End Sub))
+        TestApp.Run(Sub() frm.tsbView.PerformClick())
+        Assert.Equal("1,2", Grid(frm))
+        Assert.Equal("1|Certificated|MARIA LOPEZ|Mathematics Teacher|Additional math section for grade 9|2026|0010|HRCLERK|P",
+                     TestApp.Run(Function() String.Join("|", frm.ctlReqNewPositionFund.grdMain.Rows(0).Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value)))))
+
+        Assert.Equal("1,2,3,4", Search(frm, Sub(c) c.cboStatus.SelectedValue = "A"))
+        Assert.Equal("3,4", Search(frm, Sub(c) c.cboStatus.SelectedValue = "S"))
+        Assert.Equal("2,3", Search(frm, Sub(c)
+                                            c.txtWarrLow.Text = "2"
+                                            c.txtWarrHigh.Text = "3"
+                                        End Sub))
+        Assert.Equal("3,4", Search(frm, Sub(c) c.txtWarrLow.Text = "3"))
+        Assert.Equal("1,2", Search(frm, Sub(c) c.txtWarrHigh.Text = "2"))
+        Assert.Equal("1,3", Search(frm, Sub(c) c.cboLocation.SelectedValue = "0010"))
+        Assert.Equal("3,4", Search(frm, Sub(c) c.cboForFY.SelectedValue = "2027"))
+        Assert.Equal("1,3", Search(frm, Sub(c) c.cboSearchInfo.SelectedValue = "C"))
+        Assert.Equal("2,4", Search(frm, Sub(c) c.cboSearchInfo.SelectedValue = "D"))
+        Assert.Equal("1,3", Search(frm, Sub(c) c.txtPositionTitle.Text = "the"))
+        Assert.Equal("1,3", Search(frm, Sub(c) c.txtRequestedBy.Text = "maria"))
+        Assert.Equal("2,4", Search(frm, Sub(c) c.txtAuditID.Text = "HRMGR"))
+        Assert.Equal("2,4", Search(frm, Sub(c) c.dtpStart.DateOnScreen = #2/1/2026#))
+        Assert.Equal("1,3", Search(frm, Sub(c) c.dtpEnd.DateOnScreen = #1/31/2026#))
+        Assert.Equal("2,3", Search(frm, Sub(c)
+                                            c.dtpStart.DateOnScreen = #1/15/2026#
+                                            c.dtpEnd.DateOnScreen = #2/5/2026#
+                                        End Sub))
+        Assert.Equal("1,2", Search(frm, Sub(c) c.cboDistrict.SelectedValue = "02"))
+        Assert.Equal("", Search(frm, Sub(c) c.txtPositionTitle.Text = "no such title"))
+        Assert.Empty(TestApp.TakeMessages())
+    End Sub
+
+    <Fact>
+    Public Sub ASingleMatchOpensTheRequestAtOnce()
+        Dim frm = OpenPanel()
+        Dim seen = OnRequestForm(Sub() Search(frm, Sub(c) c.txtPositionTitle.Text = "custodian"), AddressOf Shows)
+        Assert.Equal("UPDATE_MODE|000000002|Custodian", seen)
+        Assert.Equal("2", Grid(frm))
+    End Sub
+End Class
