@@ -551,7 +551,7 @@ Partial Class uctReqNewPosition
         Me.cboForFY.Location = New System.Drawing.Point(140, 93)
         Me.cboForFY.Name = "cboForFY"
         Me.cboForFY.Size = New System.Drawing.Size(55, 22)
-        Me.cboForFY.Sorted = True
+        Me.cboForFY.Sorted = False
         Me.cboForFY.TabIndex = 4
         '
         'Label2

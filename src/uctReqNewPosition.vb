@@ -474,7 +474,7 @@ Public Class uctReqNewPosition
     Sub CopyRequest()
 
         'Open grid request form for type = class
-        Dim OpenRequest As New frmReqNewPosition(DATA_FORM_MODE.DataModeAdd, _LN, Me, UserDiNo, True)
+        Dim OpenRequest As New frmReqNewPosition(DATA_FORM_MODE.DataModeAdd, _LN, Me, _SearchedDistrict, True)
         Try
             OpenRequest.ShowDialog(Me)
         Catch
@@ -669,8 +669,8 @@ Public Class uctReqNewPosition
     End Sub
 
     ''' <summary>
-    ''' Set at search time and used by Inspect and Submit, so both act on the district the grid was
-    ''' loaded for even if the combo has changed since. Add and Copy use UserDiNo instead.
+    ''' Set at search time and used by Inspect, Copy and Submit, so they act on the district the
+    ''' grid was loaded for even if the combo has changed since. Add uses UserDiNo instead.
     ''' </summary>
     Dim _SearchedDistrict As String = ""
     Friend Sub PerformSearch()

@@ -47,6 +47,11 @@ Public Class PanelTests
         Return TestApp.Run(Function() String.Join(",", frm.ctlReqNewPositionFund.grdMain.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value))))
     End Function
 
+    ''' <summary>Chooses the entry shown with this text, as the user does.</summary>
+    Private Shared Sub Pick(cb As ComboBox, shown As String)
+        cb.SelectedIndex = cb.FindStringExact(shown)
+    End Sub
+
     ''' <summary>Every criterion at its default, then set, then Retrieve (F3); the numbers found.</summary>
     Private Shared Function Search(frm As frmMain, criteria As Action(Of uctReqNewPosition)) As String
         TestApp.Run(Sub()
@@ -145,21 +150,21 @@ Public Class PanelTests
                                                End Sub))
         TestApp.Run(Sub() frm.tsbView.PerformClick())
         Assert.Equal("1,2", Grid(frm))
-        Assert.Equal("1|Certificated|MARIA LOPEZ|Mathematics Teacher|Additional math section for grade 9|2026|0010|HRCLERK|P",
+        Assert.Equal("1|Certificated|MARIA LOPEZ|Mathematics Teacher|Additional math section for grade 9|2026|0030|HRCLERK|P",
                      TestApp.Run(Function() String.Join("|", frm.ctlReqNewPositionFund.grdMain.Rows(0).Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value)))))
 
-        Assert.Equal("1,2,3,4", Search(frm, Sub(c) c.cboStatus.SelectedValue = "A"))
-        Assert.Equal("3,4", Search(frm, Sub(c) c.cboStatus.SelectedValue = "S"))
+        Assert.Equal("1,2,3,4", Search(frm, Sub(c) Pick(c.cboStatus, "All")))
+        Assert.Equal("3,4", Search(frm, Sub(c) Pick(c.cboStatus, "Submitted")))
         Assert.Equal("2,3", Search(frm, Sub(c)
                                             c.txtWarrLow.Text = "2"
                                             c.txtWarrHigh.Text = "3"
                                         End Sub))
         Assert.Equal("3,4", Search(frm, Sub(c) c.txtWarrLow.Text = "3"))
         Assert.Equal("1,2", Search(frm, Sub(c) c.txtWarrHigh.Text = "2"))
-        Assert.Equal("1,3", Search(frm, Sub(c) c.cboLocation.SelectedValue = "0010"))
-        Assert.Equal("3,4", Search(frm, Sub(c) c.cboForFY.SelectedValue = "2027"))
-        Assert.Equal("1,3", Search(frm, Sub(c) c.cboSearchInfo.SelectedValue = "C"))
-        Assert.Equal("2,4", Search(frm, Sub(c) c.cboSearchInfo.SelectedValue = "D"))
+        Assert.Equal("2,4", Search(frm, Sub(c) Pick(c.cboLocation, "0020 - Lincoln Elementary")))
+        Assert.Equal("3,4", Search(frm, Sub(c) Pick(c.cboForFY, "2027")))
+        Assert.Equal("1,3", Search(frm, Sub(c) Pick(c.cboSearchInfo, "Certificated")))
+        Assert.Equal("2,4", Search(frm, Sub(c) Pick(c.cboSearchInfo, "Classified")))
         Assert.Equal("1,3", Search(frm, Sub(c) c.txtPositionTitle.Text = "the"))
         Assert.Equal("1,3", Search(frm, Sub(c) c.txtRequestedBy.Text = "maria"))
         Assert.Equal("2,4", Search(frm, Sub(c) c.txtAuditID.Text = "HRMGR"))
@@ -169,7 +174,7 @@ Public Class PanelTests
                                             c.dtpStart.DateOnScreen = #1/15/2026#
                                             c.dtpEnd.DateOnScreen = #2/5/2026#
                                         End Sub))
-        Assert.Equal("1,2", Search(frm, Sub(c) c.cboDistrict.SelectedValue = "02"))
+        Assert.Equal("1,2", Search(frm, Sub(c) Pick(c.cboDistrict, "02 - Teltanor Valley Elementary")))
         Assert.Equal("", Search(frm, Sub(c) c.txtPositionTitle.Text = "no such title"))
         Assert.Empty(TestApp.TakeMessages())
     End Sub
@@ -180,5 +185,100 @@ Public Class PanelTests
         Dim seen = OnRequestForm(Sub() Search(frm, Sub(c) c.txtPositionTitle.Text = "custodian"), AddressOf Shows)
         Assert.Equal("UPDATE_MODE|000000002|Custodian", seen)
         Assert.Equal("2", Grid(frm))
+    End Sub
+
+    <Fact>
+    Public Sub ClearPutsTheCriteriaBackToTheDefaultsAndEmptiesTheGrid()
+        Dim frm = OpenPanel()
+        Dim ctl = frm.ctlReqNewPositionFund
+        Assert.Equal("1,2", Search(frm, Sub(c)
+                                            Pick(c.cboDistrict, "02 - Teltanor Valley Elementary")
+                                            c.txtRequestedBy.Text = "jane"
+                                            c.dtpStart.DateOnScreen = #1/1/2026#
+                                        End Sub))
+        TestApp.Run(Sub()
+                        Pick(ctl.cboSearchInfo, "Classified")
+                        Pick(ctl.cboStatus, "Submitted")
+                    End Sub)
+        Assert.True(TestApp.Run(Function() frm.tsbInspect.Enabled AndAlso frm.tsbCopy.Enabled))
+        TestApp.Run(Sub() frm.tsmClearSelection.PerformClick())
+        Assert.Equal("01||P||False", TestApp.Run(Function() String.Join("|", ctl.cboDistrict.SelectedValue, ctl.cboSearchInfo.SelectedValue,
+            ctl.cboStatus.SelectedValue, ctl.txtRequestedBy.Text, ctl.dtpStart.DateOnScreen > #1/1/2000#)))
+        Assert.Equal("", Grid(frm))
+        Assert.False(TestApp.Run(Function() frm.tsbInspect.Enabled OrElse frm.tsbCopy.Enabled))
+        TestApp.Run(Sub() frm.tsbView.PerformClick())
+        Assert.Equal("1,2", Grid(frm))
+    End Sub
+
+    <Fact>
+    Public Sub GridOutputWritesTheRowsToTheGridsSaveLocation()
+        Dim frm = OpenPanel()
+        Search(frm, Sub(c) Pick(c.cboStatus, "Submitted"))
+        TestApp.Run(Sub() frm.tsbGridOutput.PerformClick())
+        Dim file As String = Directory.GetFiles(Path.Combine(TestApp.UserFolder, "temp"), "*.csv").Single
+        Assert.Equal({"Req No,Type,Requested By,Position Title,Description,For FY,Loc,Audit ID,Status",
+                      "3,Certificated,MARIA LOPEZ,Speech Therapist,Speech therapist for special education,2026,0010,HRCLERK,O",
+                      "4,Classified,TOM WELLS,Instructional Aide,Classroom aide for grade 2,2026,0020,HRCLERK,O"},
+                     IO.File.ReadAllLines(file))
+        Assert.Equal("Grid output saved to " & file, TestApp.Run(Function() frm.Controls.OfType(Of StatusStrip).Single.Items(0).Text))
+    End Sub
+
+    <Fact>
+    Public Sub InspectAddAndCopyOpenTheRequestFormInTheirModes()
+        Dim frm = OpenPanel()
+        ' Inspect (double-click on a row) reads the request from the district searched.
+        Search(frm, Sub(c) Pick(c.cboDistrict, "02 - Teltanor Valley Elementary"))
+        Dim g = frm.ctlReqNewPositionFund.grdMain
+        Assert.Equal("UPDATE_MODE|000000002|Bus Driver", OnRequestForm(
+            Sub()
+                g.CurrentCell = g.Rows(1).Cells(1)
+                GetType(DataGridView).GetMethod("OnCellDoubleClick", Flags).Invoke(g, {New DataGridViewCellEventArgs(1, 1)})
+            End Sub, AddressOf Shows))
+        ' Copy (context menu) fills a new request from the selected one; Add (Shift+F6) opens an empty one.
+        RightClickRow(frm, 0)
+        Assert.Equal("ADD_MODE|** New **|Science Teacher", OnRequestForm(Sub() frm.ctlReqNewPositionFund.cmnuCopy.PerformClick(), AddressOf Shows))
+        Assert.Equal("ADD_MODE|** New **|", OnRequestForm(Sub() frm.tsmAdd.PerformClick(), AddressOf Shows))
+    End Sub
+
+    <Fact>
+    Public Sub SubmitOnAPendingRowMovesItToSubmitted()
+        Dim frm = OpenPanel()
+        Dim ctl = frm.ctlReqNewPositionFund
+        TestApp.Run(Sub() frm.tsbView.PerformClick())
+        RightClickRow(frm, 1)
+        Assert.Equal("2|True|False", TestApp.Run(Function() $"{ctl.SelectedRequestNumber}|{ctl.cmnuSubmit.Enabled}|{ctl.cmnuShow.Enabled}"))
+        TestApp.Run(Sub() ctl.cmnuSubmit.PerformClick())
+        Assert.Equal({"Status Updated."}, TestApp.TakeMessages())
+        Assert.Equal("1", Search(frm, Sub(c) Pick(c.cboStatus, "Pending")))
+        TestApp.TakeMessages()
+        Assert.Equal("2,3,4", Search(frm, Sub(c) Pick(c.cboStatus, "Submitted")))
+        RightClickRow(frm, 0)
+        Assert.Equal("2|False|True", TestApp.Run(Function() $"{ctl.SelectedRequestNumber}|{ctl.cmnuSubmit.Enabled}|{ctl.cmnuShow.Enabled}"))
+    End Sub
+
+    <Fact>
+    Public Sub ReadAccessAllowsNoAddOrCopy()
+        Dim frm = OpenPanel(Sub()
+                                Dim file As String = Path.Combine(TestApp.DataFolder, "api", "menu.json")
+                                Dim menu = JArray.Parse(IO.File.ReadAllText(file))
+                                menu.Single(Function(m) CStr(m("Description")) = "New Position Requests")("AccessFlag") = "R"
+                                IO.File.WriteAllText(file, menu.ToString)
+                            End Sub)
+        Dim buttons As Func(Of String) = Function() $"{frm.tsbView.Enabled} {frm.tsbClearSelection.Enabled} {frm.tsbGridOutput.Enabled} {frm.tsbAdd.Enabled} {frm.tsbCopy.Enabled} {frm.tsmAdd.Enabled} {frm.tsmCopy.Enabled}"
+        Assert.Equal("True True True False False False False", TestApp.Run(buttons))
+        TestApp.Run(Sub() frm.tsbView.PerformClick())
+        Assert.Equal("1,2", Grid(frm))
+        Assert.Equal("True True True False False False False", TestApp.Run(buttons))
+    End Sub
+
+    <Fact>
+    Public Sub CallTypeOneStartOpensTheRequestGiven()
+        TestApp.ResetData()
+        Dim seen = OnRequestForm(Nothing, AddressOf Shows, {"CallType=1", "ReqNo=3"})
+        Assert.Equal("UPDATE_MODE|000000003|Speech Therapist", seen)
+        Dim frm = EntryPoint.MainForm
+        Dim ctl = frm.ctlReqNewPositionFund
+        Assert.Equal("3|3|A|3", TestApp.Run(Function() String.Join("|", ctl.txtWarrLow.Text, ctl.txtWarrHigh.Text, ctl.cboStatus.SelectedValue, Grid(frm))))
+        Assert.StartsWith("New Position Requests - 01 - ", TestApp.Run(Function() frm.Text))
     End Sub
 End Class
