@@ -2,22 +2,22 @@ Imports System.IO
 Imports System.Reflection
 Imports Newtonsoft.Json.Linq
 Imports System.Threading.Tasks
-Imports TELTANORSystem.ConstantsAndStructures.TELTANOREnumerations
 
 ''' <summary>
 ''' The request search panel (J9-J15) as the main window joins it, and the CallType=1 start (J4).
-''' Seed, district 01: 1 and 2 pending, 3 and 4 submitted; 1 and 3 certificated at location 0010,
-''' requested by MARIA LOPEZ; district 02: 1 pending, 2 submitted.
+''' Seed, district 01: 1 and 2 pending, 3 and 4 submitted; 1 and 3 certificated, requested by
+''' MARIA LOPEZ; 2 and 4 at location 0020; district 02: 1 pending, 2 submitted. (Show, J16, is
+''' in WorkflowTests.)
 ''' </summary>
 Public Class PanelTests
     Private Shared ReadOnly Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
     ''' <summary>Fresh data (changed by prepare), the program started and "New Position Requests"
     ''' opened with the Enter key in the tree.</summary>
-    Private Shared Function OpenPanel(Optional prepare As Action = Nothing, Optional args As String() = Nothing) As frmMain
+    Private Shared Function OpenPanel(Optional prepare As Action = Nothing) As frmMain
         TestApp.ResetData()
         If prepare IsNot Nothing Then prepare()
-        Dim frm As frmMain = TestApp.Start(If(args, New String() {}))
+        Dim frm As frmMain = TestApp.Start()
         TestApp.Run(Sub()
                         frm.treeAP.Focus()
                         frm.treeAP.SelectedNode = frm.treeAP.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "New Position Requests")
@@ -93,7 +93,7 @@ Public Class PanelTests
             If result IsNot Nothing AndAlso Not result.Equals(False) Then Return result
             Threading.Thread.Sleep(50)
         Next
-        Throw New TimeoutException("waited in vain: " & String.Join(",", TestApp.Messages) & " / " & String.Join(",", TestApp.Run(Function() Application.OpenForms.Cast(Of Form).Select(Function(f) f.Name & ":" & f.Visible & ":" & f.Modal & ":" & If(TypeOf f Is frmReqNewPosition, CType(f, frmReqNewPosition).txtReqNumber.Text & ":" & CStr(f.GetType.GetField("_InitialLoad", Flags).GetValue(f)) & CStr(f.GetType.GetField("_GroupsLoaded", Flags).GetValue(f)), "")).ToList)))
+        Throw New TimeoutException("waited in vain; open: " & String.Join(",", TestApp.Run(Function() Application.OpenForms.Cast(Of Form).Select(Function(f) f.Name).ToList)))
     End Function
 
     ''' <summary>Posts the command, which opens the request form, waits until the form has loaded,
