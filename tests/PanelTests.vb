@@ -72,21 +72,6 @@ Public Class PanelTests
         Return Grid(frm)
     End Function
 
-    ''' <summary>Stops the test's own timer (TestApp's answering of modal windows, which would close
-    ''' the request form at once) until the returned action starts it again.</summary>
-    Private Shared Function PauseAnswers() As Action
-        Dim x11 As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11")
-        Dim queues = CType(x11.GetField("MessageQueues", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), Hashtable)
-        Dim tick As FieldInfo = GetType(Windows.Forms.Timer).GetField("Tick", Flags)
-        Dim paused As New List(Of Windows.Forms.Timer)
-        For Each queue As Object In queues.Values
-            paused.AddRange(CType(queue.GetType.GetField("timer_list", Flags).GetValue(queue), ArrayList).Cast(Of Windows.Forms.Timer).Where(
-                Function(t) t.Enabled AndAlso CType(tick.GetValue(t), EventHandler).Method.DeclaringType.Assembly Is GetType(PanelTests).Assembly))
-        Next
-        paused.ForEach(Sub(t) t.Stop())
-        Return Sub() paused.ForEach(Sub(t) t.Start())
-    End Function
-
     Private Shared Function WaitFor(Of T)(found As Func(Of T)) As T
         For i As Integer = 1 To 300
             Dim result As T = TestApp.Run(found)
@@ -100,7 +85,8 @@ Public Class PanelTests
     ''' returns what check reads from it and closes it with its Close button (No to a save prompt).
     ''' With start, the program is started with these arguments instead (its start opens the form).</summary>
     Private Shared Function OnRequestForm(command As Action, check As Func(Of frmReqNewPosition, String), Optional start As String() = Nothing) As String
-        Dim restart As Action = TestApp.Run(Function() PauseAnswers())
+        ' Shown with ShowDialog: left open while the test reads it.
+        TestApp.KeepOpen.Add(GetType(frmReqNewPosition))
         Try
             Dim starting As Task(Of frmMain) = Nothing
             If start Is Nothing Then
@@ -113,15 +99,14 @@ Public Class PanelTests
             Dim seen As String = TestApp.Run(Function() check(req))
             TestApp.Answers.Enqueue(DialogResult.No)
             TestApp.Run(Sub()
-                            restart()
-                            restart = Nothing
+                            TestApp.KeepOpen.Clear()
                             req.tsbExit.PerformClick()
                         End Sub)
             WaitFor(Function() Not req.Visible)
             starting?.Wait()
             Return seen
         Finally
-            If restart IsNot Nothing Then TestApp.Run(restart)
+            TestApp.KeepOpen.Clear()
             TestApp.Answers.Clear()
         End Try
     End Function

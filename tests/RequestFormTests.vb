@@ -9,6 +9,11 @@ Imports Newtonsoft.Json.Linq
 ''' Copy in the main window.
 ''' </summary>
 Public Class RequestFormTests
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        TestApp.KeepOpen.Clear()
+    End Sub
 
     ' ---- helpers ---------------------------------------------------------------------------
 

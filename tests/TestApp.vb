@@ -43,7 +43,6 @@ Friend Module TestApp
     ''' <summary>Starts the program afresh (new main window) with the arguments, from fresh data.</summary>
     Public Function Start(ParamArray args() As String) As frmMain
         EnsureThread()
-        KeepOpen.Clear()
         Return Run(Function()
                        EntryPoint.Start(args)
                        EntryPoint.MainForm.Show()
@@ -83,6 +82,7 @@ Friend Module TestApp
         TELTANORSystem.StandIns.StandInData.DataFolder = DataFolder
         TELTANORGlobal.TELTANORPathDataQCCUser = UserFolder
         QSSXDSProxy.ResetSettingsCache()
+        KeepOpen.Clear()
     End Sub
 
     Private Sub EnsureThread()

@@ -8,10 +8,12 @@ Namespace TELTANORSystem.TELTANORNetBase
         ''' <summary>Saves the form's image; returns the file written.</summary>
         Public Shared Function PrintForm(frm As Form, b1 As Boolean, b2 As Boolean) As String
             Dim fileName As String = Path.Combine(TELTANORGlobal.TELTANORPathDataQCCUser, "temp", frm.Name & "_" & DateTime.Now.ToString("yyyyMMddHHmmssfff") & ".png")
-            Using bmp As New Bitmap(Math.Max(1, frm.Width), Math.Max(1, frm.Height))
-                Using g As Graphics = Graphics.FromImage(bmp)
-                    g.CopyFromScreen(frm.Location, Point.Empty, bmp.Size)
-                End Using
+            ' What is on the screen is copied from it (DrawToBitmap paints only the background under
+            ' Mono); a part off the screen keeps that background.
+            Dim onScreen As Rectangle = Rectangle.Intersect(frm.Bounds, Screen.FromControl(frm).Bounds)
+            Using bmp As New Bitmap(Math.Max(1, frm.Width), Math.Max(1, frm.Height)), g As Graphics = Graphics.FromImage(bmp)
+                frm.DrawToBitmap(bmp, New Rectangle(Point.Empty, bmp.Size))
+                If Not onScreen.IsEmpty Then g.CopyFromScreen(onScreen.Location, New Point(onScreen.X - frm.Left, onScreen.Y - frm.Top), onScreen.Size)
                 bmp.Save(fileName, Imaging.ImageFormat.Png)
             End Using
             TELTANORGlobal.SetFormDisplayStatus(frm, "Printed to " & fileName)
