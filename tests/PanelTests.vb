@@ -184,11 +184,14 @@ Public Class PanelTests
         TestApp.Run(Sub()
                         Pick(ctl.cboSearchInfo, "Classified")
                         Pick(ctl.cboStatus, "Submitted")
+                        Pick(ctl.cboLocation, "0020 - Lincoln Elementary")
+                        Pick(ctl.cboForFY, "2027")
                     End Sub)
         Assert.True(TestApp.Run(Function() frm.tsbInspect.Enabled AndAlso frm.tsbCopy.Enabled))
         TestApp.Run(Sub() frm.tsmClearSelection.PerformClick())
-        Assert.Equal("01||P||False", TestApp.Run(Function() String.Join("|", ctl.cboDistrict.SelectedValue, ctl.cboSearchInfo.SelectedValue,
-            ctl.cboStatus.SelectedValue, ctl.txtRequestedBy.Text, ctl.dtpStart.DateOnScreen > #1/1/2000#)))
+        Assert.Equal("01||P||False|", TestApp.Run(Function() String.Join("|", ctl.cboDistrict.SelectedValue, ctl.cboSearchInfo.SelectedValue,
+            ctl.cboStatus.SelectedValue, ctl.txtRequestedBy.Text, ctl.dtpStart.DateOnScreen > #1/1/2000#, ctl.cboForFY.SelectedValue)))
+        Assert.Equal("", TestApp.Run(Function() ctl.cboLocation.SelectedValue.ToString.Trim))
         Assert.Equal("", Grid(frm))
         Assert.False(TestApp.Run(Function() frm.tsbInspect.Enabled OrElse frm.tsbCopy.Enabled))
         TestApp.Run(Sub() frm.tsbView.PerformClick())

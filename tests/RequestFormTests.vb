@@ -145,7 +145,7 @@ Public Class RequestFormTests
     Public Sub AddOpensAnEmptyNewRequest()
         Dim frm = OpenPanel()
         Dim req = OpenRequest(frm, frm.tsbAdd)
-        Assert.Equal("** New **| |||||||| ||||||00010101", Fields(req))
+        Assert.Equal("** New **| ||||      |    |      |    | |  ||    |||00010101", Fields(req))
         Assert.Equal(0, TestApp.Run(Function() req.grdMain.RowCount))
         Assert.Equal("26", TestApp.Run(Function() req.cboFiscalYear.Text))
         Assert.False(TestApp.Run(Function() req.tsbSaveAndSubmit.Enabled))
@@ -291,7 +291,7 @@ Public Class RequestFormTests
                         pick.btnOK.PerformClick()
                     End Sub)
         WaitFor(Function() req.txtPositionName.Text <> "")
-        Assert.Equal("** New **| ||Instructional Aide||000205|0200|000001|0020| |||CL11|0.5000|5.00|20260701", Fields(req))
+        Assert.Equal("** New **| ||Instructional Aide||000205|0200|000001|0020| |  ||CL11|0.5000|5.00|20260701", Fields(req))
         Assert.Equal("20270630|10.00|180.00|3.50|02|A|02", TestApp.Run(Function() String.Join("|", req.dtpEnd.DateOnScreen.ToString("yyyyMMdd"),
             req.txtMonthYear.Text, req.txtDaysYear.Text, req.txtHoursDay.Text, req.Placement1.SalarySchedule, req.Placement1.Range.Trim, req.Placement1.Step)))
         CloseAll()

@@ -69,8 +69,8 @@ Namespace TELTANORSystem.TELTANORNetBase
         End Sub
 
         ''' <summary>
-        ''' Blanks the entry controls inside the control: text boxes, unbound combo boxes' choice,
-        ''' check boxes, date pickers (to their zero date); bound lists stay.
+        ''' Blanks the entry controls inside the control: text boxes, check boxes, date pickers (to
+        ''' their zero date); combo boxes go back to their first entry, their lists stay.
         ''' </summary>
         Public Sub ClearControl(ctl As Control)
             For Each child As Control In ctl.Controls
@@ -80,8 +80,9 @@ Namespace TELTANORSystem.TELTANORNetBase
                     child.Text = ""
                 ElseIf TypeOf child Is CheckBox Then
                     DirectCast(child, CheckBox).Checked = False
-                ElseIf TypeOf child Is ComboBox AndAlso DirectCast(child, ComboBox).DataSource Is Nothing Then
-                    DirectCast(child, ComboBox).SelectedIndex = -1
+                ElseIf TypeOf child Is ComboBox Then
+                    Dim combo As ComboBox = DirectCast(child, ComboBox)
+                    combo.SelectedIndex = If(combo.Items.Count > 0, 0, -1)
                 Else
                     ClearControl(child)
                 End If
