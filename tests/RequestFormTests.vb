@@ -142,6 +142,14 @@ Public Class RequestFormTests
     End Sub
 
     <Fact>
+    Public Sub WithoutWriteAccessToTheModuleNothingCanBeSaved()
+        Dim frm = OpenPanel(Sub() File.WriteAllText(Path.Combine(TestApp.DataFolder, "security.txt"), "QPERSONNEL.HRREQ=R"))
+        Dim req = OpenRequest(frm, frm.tsbInspect, 1)
+        Assert.Equal("False False False False", TestApp.Run(Function() String.Join(" ", req.tsbSave.Enabled, req.tsbSaveClose.Enabled, req.tsbSaveAndSubmit.Enabled, req.tsbCopy.Enabled)))
+        CloseAll()
+    End Sub
+
+    <Fact>
     Public Sub AddOpensAnEmptyNewRequest()
         Dim frm = OpenPanel()
         Dim req = OpenRequest(frm, frm.tsbAdd)
