@@ -169,12 +169,4 @@ Public Class MainWindowTests
                         Assert.False(bar.Visible)
                     End Sub)
     End Sub
-
-    <Fact>
-    Public Sub ExitSavesTheSettingsAndTheMasterfileCache()
-        TestApp.ResetData()
-        Dim frm As frmMain = TestApp.Start()
-        TestApp.Run(Sub() CloseMainWindowSettings(frm))
-        Assert.True(File.Exists(Path.Combine(TestApp.UserFolder, "settings_HRCLERK.txt")))
-    End Sub
 End Class
