@@ -138,7 +138,7 @@ Public Class frmMain
 
         End Select
 
-        EnableDisableFields(Nothing)
+        EnableDisableFields(holdSelectedNode)
         Me.WindowState = FormWindowState.Normal
         SetFormDisplayStatus(Me, "")
 

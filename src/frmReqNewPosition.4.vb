@@ -400,10 +400,9 @@ Partial Public Class frmReqNewPosition
         Dim dtos As List(Of TELTANORNetRestClients.DTO.HRSPay.HrwfGroupDto) = Nothing
         Dim apiCall As New TELTANORNetRestClients.WebApiSyncCalls(Of TELTANORNetRestClients.DTO.HRSPay.HrwfGroupDto)
 
-        ' The group list is fetched for the logon district, not _CurrentDist. Success is judged
-        ' only by dtos being set. When dtos stays Nothing, cboGroups is left unchanged and
-        ' _GroupsLoaded stays False.
-        Dim blnSuccess As Boolean = apiCall.GetListOfRecords(String.Format("/hrwfgroups/{0}", GlobalAPICalls.GetLogonDistrict()), dtos, os)
+        ' The group list is fetched for _CurrentDist. Success is judged only by dtos being set.
+        ' When dtos stays Nothing, cboGroups is left unchanged and _GroupsLoaded stays False.
+        Dim blnSuccess As Boolean = apiCall.GetListOfRecords(String.Format("/hrwfgroups/{0}", _CurrentDist), dtos, os)
 
         If Not IsNothing(dtos) Then
 

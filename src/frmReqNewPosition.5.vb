@@ -260,8 +260,8 @@ Partial Public Class frmReqNewPosition
         Dim msg As String = ""
         Dim recs As List(Of TELTANORNetRestClients.DTO.HRSPay.HrwfFunctionDto) = Nothing
         Dim syncCall As New TELTANORNetRestClients.WebApiSyncCalls(Of TELTANORNetRestClients.DTO.HRSPay.HrwfFunctionDto)
-        ' Workflow functions are fetched for the logon district only.
-        Dim success As Boolean = syncCall.GetListOfRecords($"/hrwffunctions/{GlobalAPICalls.GetLogonDistrict()}", recs, msg)
+        ' Workflow functions are fetched for the request's district.
+        Dim success As Boolean = syncCall.GetListOfRecords($"/hrwffunctions/{_CurrentDist}", recs, msg)
         Dim f As List(Of TELTANORNetRestClients.DTO.HRSPay.HrwfFunctionDto) = recs.
             Where(Function(x) x.FunctionType.TrimEnd = "001001").ToList
         If f.Count = 0 Then

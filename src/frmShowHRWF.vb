@@ -169,7 +169,7 @@ Public Class frmShowHRWF
             selRequestNumber = DirectCast(_Parent, uctReqNewPosition).SelectedRequestNumber
             ' The series is fixed, so the Select below always picks PositionRequest.
             selSeries = "001001"
-            selSourceId = TELTANORClass.UserDiNo
+            selSourceId = DirectCast(_Parent, uctReqNewPosition).SelectedRequestDistrict
             Dim selAttYear As String = DirectCast(_Parent, uctReqNewPosition).SelectedRequestYear
 
             Select Case selSeries
@@ -363,7 +363,7 @@ Public Class frmShowHRWF
             Dim strDistrictDataDisplayName = DistrictRecord.DisplayDistrict(MainForm.CurrentDistrict, MainForm.CurrentYear)
             CoreRoutines.SetupFormCaption(Me, _
                        "HR Requests", _
-                       TELTANORClass.UserDiNo & " - " & strDistrictDataDisplayName, _
+                       strDistrictDataDisplayName, _
                        "TELTANOR/OASIS")
 
         Catch ex As Exception
@@ -413,7 +413,7 @@ Public Class frmShowHRWF
 
         Dim lstAppsFromREST As List(Of HrrqValidApproversDto) = Nothing
         Dim RestApi As New WebApiSyncCalls(Of HrrqValidApproversDto)
-        Dim success As Boolean = RestApi.GetListOfRecords(String.Format("/hrrqAppRoute/ValidApprovers/{0}/{1}/{2}", GlobalAPICalls.GetLogonDistrict, DirectCast(_Parent, uctReqNewPosition).SelectedRequestYear, DirectCast(_Parent, uctReqNewPosition).SelectedRequestNumber), lstAppsFromREST, strErrorMsg)
+        Dim success As Boolean = RestApi.GetListOfRecords(String.Format("/hrrqAppRoute/ValidApprovers/{0}/{1}/{2}", DirectCast(_Parent, uctReqNewPosition).SelectedRequestDistrict, DirectCast(_Parent, uctReqNewPosition).SelectedRequestYear, DirectCast(_Parent, uctReqNewPosition).SelectedRequestNumber), lstAppsFromREST, strErrorMsg)
 
         ' An empty result adds no rows, so the approver section simply shows nothing for this
         ' request.
@@ -466,7 +466,7 @@ Public Class frmShowHRWF
 
         Dim lstChgsFromREST As List(Of HrrqChgLogDto) = Nothing
         Dim RestApi As New WebApiSyncCalls(Of HrrqChgLogDto)
-        Dim success As Boolean = RestApi.GetListOfRecords(String.Format("/hrrqAppRoute/ChangeLog/{0}/{1}/{2}", GlobalAPICalls.GetLogonDistrict, DirectCast(_Parent, uctReqNewPosition).SelectedRequestYear, DirectCast(_Parent, uctReqNewPosition).SelectedRequestNumber), lstChgsFromREST, strErrorMsg)
+        Dim success As Boolean = RestApi.GetListOfRecords(String.Format("/hrrqAppRoute/ChangeLog/{0}/{1}/{2}", DirectCast(_Parent, uctReqNewPosition).SelectedRequestDistrict, DirectCast(_Parent, uctReqNewPosition).SelectedRequestYear, DirectCast(_Parent, uctReqNewPosition).SelectedRequestNumber), lstChgsFromREST, strErrorMsg)
 
         ' An empty change log adds no rows and the other sections are unaffected.
         If lstChgsFromREST.Count = 0 Then
@@ -508,7 +508,7 @@ Public Class frmShowHRWF
 
         Dim lstHistFromREST As List(Of HRRQRoutingHistoryDto) = Nothing
         Dim RestApi As New WebApiSyncCalls(Of HRRQRoutingHistoryDto)
-        Dim success As Boolean = RestApi.GetListOfRecords(String.Format("/hrrqAppRoute/RoutingHistory/{0}/{1}/{2}", GlobalAPICalls.GetLogonDistrict, DirectCast(_Parent, uctReqNewPosition).SelectedRequestYear, DirectCast(_Parent, uctReqNewPosition).SelectedRequestNumber), lstHistFromREST, strErrorMsg)
+        Dim success As Boolean = RestApi.GetListOfRecords(String.Format("/hrrqAppRoute/RoutingHistory/{0}/{1}/{2}", DirectCast(_Parent, uctReqNewPosition).SelectedRequestDistrict, DirectCast(_Parent, uctReqNewPosition).SelectedRequestYear, DirectCast(_Parent, uctReqNewPosition).SelectedRequestNumber), lstHistFromREST, strErrorMsg)
         ' Clearing the shared table here is why GetDataRecords must call this method first: the
         ' approver and change-log loaders only append rows, so calling either before this one
         ' would lose its rows.

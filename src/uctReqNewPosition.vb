@@ -49,6 +49,13 @@ Public Class uctReqNewPosition
         End Get
     End Property
 
+    ''' <summary>The district the grid was loaded for.</summary>
+    ReadOnly Property SelectedRequestDistrict() As String
+        Get
+            Return _SearchedDistrict
+        End Get
+    End Property
+
     ReadOnly Property SelectedRequestDescription() As String
         Get
             Try
