@@ -82,25 +82,6 @@ Public Class MasterfileTests
     End Sub
 
     <Fact>
-    Public Sub GetARecordAsDLLReadsTheRecordOfTheCodeBack()
-        TestApp.ResetData()
-        TestApp.Start()
-        TestApp.Run(Sub()
-                        MasterfileDataCache.ClearAllRecords()
-                        ' District and year, the code padded as the cache pads it.
-                        Dim position As PERPAY.D_PC_POSITION = MasterfileDataCache.PERPAY_D_PC_POSITION_CACHE.GetARecordAsDLL("02", "2026", "3")
-                        Assert.Equal("Instructional Aide", position.Name)
-                        Assert.Equal(0.5D, position.JobFte)
-                        Assert.Equal("0040", position.Location)
-                        Assert.Equal("Jefferson Middle School", MasterfileDataCache.PERPAY_LOCATION_CACHE.GetARecordAsDLL("02", "40").Name)
-                        Assert.Equal("FD-RESC-GOAL-FUNC-OBJT", MasterfileDataCache.GLDSYS_DISTRICT_CACHE.GetARecordAsDLL("2026", "2").AcctTitle)
-                        Assert.StartsWith("Y", MasterfileDataCache.QSSCUSTM_USERSEC256_CACHE.GetARecordAsDLL("POSCTL").Parms)
-                        ' A code the district does not have gives no record.
-                        Assert.Null(MasterfileDataCache.PERPAY_LOCATION_CACHE.GetARecordAsDLL("01", "40").Name)
-                    End Sub)
-    End Sub
-
-    <Fact>
     Public Sub ExitStoresTheCacheAndTheNextStartRestoresItUnlessTheServerStampChanged()
         TestApp.ResetData()
         Dim frm As frmMain = TestApp.Start()

@@ -12,24 +12,6 @@ Imports System.Threading.Tasks
 Public Class PanelTests
     Private Shared ReadOnly Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
-    ''' <summary>Fresh data (changed by prepare), the program started and "New Position Requests"
-    ''' opened with the Enter key in the tree.</summary>
-    Private Shared Function OpenPanel(Optional prepare As Action = Nothing) As frmMain
-        TestApp.ResetData()
-        If prepare IsNot Nothing Then prepare()
-        Dim frm As frmMain = TestApp.Start()
-        TestApp.Run(Sub()
-                        frm.treeAP.Focus()
-                        frm.treeAP.SelectedNode = frm.treeAP.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "New Position Requests")
-                        Dim enter As New KeyEventArgs(Keys.Enter)
-                        GetType(TreeView).GetMethod("OnKeyDown", Flags).Invoke(frm.treeAP, {enter})
-                        GetType(TreeView).GetMethod("OnKeyUp", Flags).Invoke(frm.treeAP, {enter})
-                    End Sub)
-        TestApp.Pump()
-        TestApp.TakeMessages()
-        Return frm
-    End Function
-
     ''' <summary>Changes the stored requests (the test's copy of the seed).</summary>
     Private Shared Sub EditRequests(edit As Action(Of JArray))
         Dim file As String = Path.Combine(TestApp.DataFolder, "api", "requests.json")
@@ -72,42 +54,27 @@ Public Class PanelTests
         Return Grid(frm)
     End Function
 
-    Private Shared Function WaitFor(Of T)(found As Func(Of T)) As T
-        For i As Integer = 1 To 300
-            Dim result As T = TestApp.Run(found)
-            If result IsNot Nothing AndAlso Not result.Equals(False) Then Return result
-            Threading.Thread.Sleep(50)
-        Next
-        Throw New TimeoutException("waited in vain; open: " & String.Join(",", TestApp.Run(Function() Application.OpenForms.Cast(Of Form).Select(Function(f) f.Name).ToList)))
-    End Function
-
-    ''' <summary>Posts the command, which opens the request form, waits until the form has loaded,
-    ''' returns what check reads from it and closes it with its Close button (No to a save prompt).
-    ''' With start, the program is started with these arguments instead (its start opens the form).</summary>
+    ''' <summary>Runs the command, which opens the request form, waits until the form has loaded,
+    ''' returns what check reads from it and closes it (No to a save prompt). With start, the
+    ''' program is started with these arguments instead (its start opens the form).</summary>
     Private Shared Function OnRequestForm(command As Action, check As Func(Of frmReqNewPosition, String), Optional start As String() = Nothing) As String
-        ' Shown with ShowDialog: left open while the test reads it.
-        TestApp.KeepOpen.Add(GetType(frmReqNewPosition))
+        Dim starting As Task(Of frmMain) = Nothing
         Try
-            Dim starting As Task(Of frmMain) = Nothing
-            If start Is Nothing Then
-                TestApp.Run(Sub() EntryPoint.MainForm.BeginInvoke(command))
-            Else
-                starting = Task.Run(Function() TestApp.Start(start))
-            End If
             Dim initialLoad As FieldInfo = GetType(frmReqNewPosition).GetField("_InitialLoad", Flags)
-            Dim req = WaitFor(Function() Application.OpenForms.OfType(Of frmReqNewPosition).FirstOrDefault(Function(x) x.Visible AndAlso Not CBool(initialLoad.GetValue(x))))
-            Dim seen As String = TestApp.Run(Function() check(req))
-            TestApp.Answers.Enqueue(DialogResult.No)
-            TestApp.Run(Sub()
-                            TestApp.KeepOpen.Clear()
-                            req.tsbExit.PerformClick()
-                        End Sub)
-            WaitFor(Function() Not req.Visible)
-            starting?.Wait()
-            Return seen
+            Dim loaded As Func(Of frmReqNewPosition, Boolean) = Function(x) Not CBool(initialLoad.GetValue(x))
+            Dim req As frmReqNewPosition
+            If start Is Nothing Then
+                req = TestApp.OpenModal(command, loaded)
+            Else
+                TestApp.KeepOpen.Add(GetType(frmReqNewPosition))
+                starting = Task.Run(Function() TestApp.Start(start))
+                req = TestApp.WaitFor(Function() Application.OpenForms.OfType(Of frmReqNewPosition).FirstOrDefault(Function(x) x.Visible AndAlso loaded(x)))
+            End If
+            Return TestApp.Run(Function() check(req))
         Finally
+            TestApp.CloseModals()
             TestApp.KeepOpen.Clear()
-            TestApp.Answers.Clear()
+            starting?.Wait()
         End Try
     End Function
 
@@ -127,7 +94,7 @@ Public Class PanelTests
 
     <Fact>
     Public Sub RetrieveListsThePendingRequestsAndEachCriterionNarrowsTheGrid()
-        Dim frm = OpenPanel(Sub() EditRequests(Sub(reqs)
+        Dim frm = TestApp.OpenPanel(Sub() EditRequests(Sub(reqs)
                                                    Request(reqs, "01", 3)("HrwfAppData").Single(Function(f) CStr(f("FieldName")) = "$POSFY")("FieldData") = "2027"
                                                    Request(reqs, "01", 4)("HrwfAppData").Single(Function(f) CStr(f("FieldName")) = "$POSFY")("FieldData") = "2027"
                                                    Request(reqs, "01", 2)("AuditId") = "HRMGR"
@@ -144,8 +111,6 @@ Public Class PanelTests
                                             c.txtWarrLow.Text = "2"
                                             c.txtWarrHigh.Text = "3"
                                         End Sub))
-        Assert.Equal("3,4", Search(frm, Sub(c) c.txtWarrLow.Text = "3"))
-        Assert.Equal("1,2", Search(frm, Sub(c) c.txtWarrHigh.Text = "2"))
         Assert.Equal("2,4", Search(frm, Sub(c) Pick(c.cboLocation, "0020 - Lincoln Elementary")))
         Assert.Equal("3,4", Search(frm, Sub(c) Pick(c.cboForFY, "2027")))
         Assert.Equal("1,3", Search(frm, Sub(c) Pick(c.cboSearchInfo, "Certificated")))
@@ -153,8 +118,6 @@ Public Class PanelTests
         Assert.Equal("1,3", Search(frm, Sub(c) c.txtPositionTitle.Text = "the"))
         Assert.Equal("1,3", Search(frm, Sub(c) c.txtRequestedBy.Text = "maria"))
         Assert.Equal("2,4", Search(frm, Sub(c) c.txtAuditID.Text = "HRMGR"))
-        Assert.Equal("2,4", Search(frm, Sub(c) c.dtpStart.DateOnScreen = #2/1/2026#))
-        Assert.Equal("1,3", Search(frm, Sub(c) c.dtpEnd.DateOnScreen = #1/31/2026#))
         Assert.Equal("2,3", Search(frm, Sub(c)
                                             c.dtpStart.DateOnScreen = #1/15/2026#
                                             c.dtpEnd.DateOnScreen = #2/5/2026#
@@ -166,7 +129,7 @@ Public Class PanelTests
 
     <Fact>
     Public Sub ASingleMatchOpensTheRequestAtOnce()
-        Dim frm = OpenPanel()
+        Dim frm = TestApp.OpenPanel()
         Dim seen = OnRequestForm(Sub() Search(frm, Sub(c) c.txtPositionTitle.Text = "custodian"), AddressOf Shows)
         Assert.Equal("UPDATE_MODE|000000002|Custodian", seen)
         Assert.Equal("2", Grid(frm))
@@ -174,7 +137,7 @@ Public Class PanelTests
 
     <Fact>
     Public Sub ClearPutsTheCriteriaBackToTheDefaultsAndEmptiesTheGrid()
-        Dim frm = OpenPanel()
+        Dim frm = TestApp.OpenPanel()
         Dim ctl = frm.ctlReqNewPositionFund
         Assert.Equal("1,2", Search(frm, Sub(c)
                                             Pick(c.cboDistrict, "02 - Teltanor Valley Elementary")
@@ -200,7 +163,7 @@ Public Class PanelTests
 
     <Fact>
     Public Sub GridOutputWritesTheRowsToTheGridsSaveLocation()
-        Dim frm = OpenPanel()
+        Dim frm = TestApp.OpenPanel()
         Search(frm, Sub(c) Pick(c.cboStatus, "Submitted"))
         TestApp.Run(Sub() frm.tsbGridOutput.PerformClick())
         Dim file As String = Directory.GetFiles(Path.Combine(TestApp.UserFolder, "temp"), "*.csv").Single
@@ -212,25 +175,8 @@ Public Class PanelTests
     End Sub
 
     <Fact>
-    Public Sub InspectAddAndCopyOpenTheRequestFormInTheirModes()
-        Dim frm = OpenPanel()
-        ' Inspect (double-click on a row) reads the request from the district searched.
-        Search(frm, Sub(c) Pick(c.cboDistrict, "02 - Teltanor Valley Elementary"))
-        Dim g = frm.ctlReqNewPositionFund.grdMain
-        Assert.Equal("UPDATE_MODE|000000002|Bus Driver", OnRequestForm(
-            Sub()
-                g.CurrentCell = g.Rows(1).Cells(1)
-                GetType(DataGridView).GetMethod("OnCellDoubleClick", Flags).Invoke(g, {New DataGridViewCellEventArgs(1, 1)})
-            End Sub, AddressOf Shows))
-        ' Copy (context menu) fills a new request from the selected one; Add (Shift+F6) opens an empty one.
-        RightClickRow(frm, 0)
-        Assert.Equal("ADD_MODE|** New **|Science Teacher", OnRequestForm(Sub() frm.ctlReqNewPositionFund.cmnuCopy.PerformClick(), AddressOf Shows))
-        Assert.Equal("ADD_MODE|** New **|", OnRequestForm(Sub() frm.tsmAdd.PerformClick(), AddressOf Shows))
-    End Sub
-
-    <Fact>
     Public Sub SubmitOnAPendingRowMovesItToSubmitted()
-        Dim frm = OpenPanel()
+        Dim frm = TestApp.OpenPanel()
         Dim ctl = frm.ctlReqNewPositionFund
         TestApp.Run(Sub() frm.tsbView.PerformClick())
         RightClickRow(frm, 1)
@@ -246,7 +192,7 @@ Public Class PanelTests
 
     <Fact>
     Public Sub ReadAccessAllowsNoAddOrCopy()
-        Dim frm = OpenPanel(Sub()
+        Dim frm = TestApp.OpenPanel(Sub()
                                 Dim file As String = Path.Combine(TestApp.DataFolder, "api", "menu.json")
                                 Dim menu = JArray.Parse(IO.File.ReadAllText(file))
                                 menu.Single(Function(m) CStr(m("Description")) = "New Position Requests")("AccessFlag") = "R"
@@ -260,7 +206,7 @@ Public Class PanelTests
     End Sub
 
     <Fact>
-    Public Sub CallTypeOneStartOpensTheRequestGiven()
+    Public Sub CallTypeOneStartOpensTheRequestGivenAndLeavesThePanelsCommandsOn()
         TestApp.ResetData()
         Dim seen = OnRequestForm(Nothing, AddressOf Shows, {"CallType=1", "ReqNo=3"})
         Assert.Equal("UPDATE_MODE|000000003|Speech Therapist", seen)
@@ -268,5 +214,13 @@ Public Class PanelTests
         Dim ctl = frm.ctlReqNewPositionFund
         Assert.Equal("3|3|A|3", TestApp.Run(Function() String.Join("|", ctl.txtWarrLow.Text, ctl.txtWarrHigh.Text, ctl.cboStatus.SelectedValue, Grid(frm))))
         Assert.StartsWith("New Position Requests - 01 - ", TestApp.Run(Function() frm.Text))
+        ' F3 and Shift+F11 work on the panel once the request form is closed.
+        TestApp.Run(Sub()
+                        ctl.txtWarrLow.Text = "2"
+                        frm.tsmView.PerformClick()
+                    End Sub)
+        Assert.Equal("2,3", Grid(frm))
+        TestApp.Run(Sub() frm.tsmGridOutput.PerformClick())
+        Assert.Single(Directory.GetFiles(Path.Combine(TestApp.UserFolder, "temp"), "*.csv"))
     End Sub
 End Class

@@ -19,19 +19,8 @@ Public Class RequestFormTests
 
     ''' <summary>Fresh seed data, the program started, HR01 opened from the tree and all requests retrieved.</summary>
     Private Shared Function OpenPanel(Optional prepare As Action = Nothing) As frmMain
-        TestApp.Run(Sub() Application.DoEvents())
-        TestApp.ResetData()
-        TestApp.Answers.Clear()
-        If prepare IsNot Nothing Then prepare()
-        Dim frm As frmMain = TestApp.Start()
+        Dim frm As frmMain = TestApp.OpenPanel(prepare)
         TestApp.Run(Sub()
-                        ' Shown with ShowDialog: the tests work in them.
-                        TestApp.KeepOpen.Add(GetType(frmReqNewPosition))
-                        TestApp.KeepOpen.Add(GetType(frmGetPosition))
-                        Dim node As LinkNode = FindNode(frm.treeAP.Nodes)
-                        frm.treeAP.SelectedNode = node
-                        GetType(TreeView).GetMethod("OnNodeMouseDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).
-                            Invoke(frm.treeAP, {New TreeNodeMouseClickEventArgs(node, MouseButtons.Left, 2, 0, 0)})
                         frm.ctlReqNewPositionFund.cboStatus.SelectedValue = "A"
                         frm.tsbView.PerformClick()
                     End Sub)
@@ -39,36 +28,10 @@ Public Class RequestFormTests
         Return frm
     End Function
 
-    Private Shared Function FindNode(nodes As TreeNodeCollection) As LinkNode
-        For Each n As TreeNode In nodes
-            Dim ln = TryCast(n, LinkNode)
-            If ln IsNot Nothing AndAlso ln.MasterFileID.Trim = "HR01" AndAlso ln.AccessFlag <> "X" Then Return ln
-            Dim found = FindNode(n.Nodes)
-            If found IsNot Nothing Then Return found
-        Next
-        Return Nothing
-    End Function
-
-    ''' <summary>Posts a command that opens a modal window and returns the window once it is ready.</summary>
-    Private Shared Function OpenModal(Of T As Form)(command As Action, ready As Func(Of T, Boolean)) As T
-        Dim before = TestApp.Run(Function() Application.OpenForms.OfType(Of T).ToList)
-        TestApp.Run(Sub() EntryPoint.MainForm.BeginInvoke(command))
-        Return WaitFor(Function() Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible AndAlso Not before.Contains(f) AndAlso ready(f)))
-    End Function
-
-    Private Shared Function WaitFor(Of T)(found As Func(Of T)) As T
-        For i As Integer = 1 To 200
-            Dim result As T = TestApp.Run(found)
-            If result IsNot Nothing AndAlso Not result.Equals(False) Then Return result
-            Thread.Sleep(50)
-        Next
-        Throw New TimeoutException("waited in vain")
-    End Function
-
     ''' <summary>Inspect, Add or Copy in the main window, on the panel's grid row.</summary>
-    Private Shared Function OpenRequest(frm As frmMain, command As ToolStripButton, Optional row As Integer = 0) As frmReqNewPosition
+    Private Shared Function OpenRequest(frm As frmMain, command As ToolStripItem, Optional row As Integer = 0) As frmReqNewPosition
         TestApp.Run(Sub() frm.ctlReqNewPositionFund.grdMain.GoToRow(row))
-        Return OpenModal(Of frmReqNewPosition)(Sub() command.PerformClick(), Function(f) f.txtReqNumber.Text <> "")
+        Return TestApp.OpenModal(Of frmReqNewPosition)(Sub() command.PerformClick(), Function(f) f.txtReqNumber.Text <> "")
     End Function
 
     ''' <summary>A toolbar button of the form; True when the form closed.</summary>
@@ -76,17 +39,6 @@ Public Class RequestFormTests
         TestApp.Run(Sub() button.PerformClick())
         Return TestApp.Run(Function() Not req.Visible)
     End Function
-
-    Private Shared Sub CloseAll()
-        TestApp.Answers.Clear()
-        TestApp.Answers.Enqueue(DialogResult.No)
-        TestApp.Run(Sub()
-                        For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso (TypeOf x Is frmReqNewPosition OrElse x.Name = "frmAttachments" OrElse x.Name = "GLAccountLookup")).ToList
-                            f.Close()
-                        Next
-                    End Sub)
-        TestApp.Answers.Clear()
-    End Sub
 
     Private Shared Function Fields(req As frmReqNewPosition) As String
         Return TestApp.Run(Function() String.Join("|", {req.txtReqNumber.Text, req.cboType.SelectedValue, req.txtRequestedBy.Text,
@@ -116,9 +68,9 @@ Public Class RequestFormTests
                            End Function)
     End Function
 
-    Private Shared Function StoredRequest(no As Integer) As JObject
+    Private Shared Function StoredRequest(no As Integer, Optional dist As String = "01") As JObject
         Return JArray.Parse(File.ReadAllText(Path.Combine(TestApp.DataFolder, "api", "requests.json"))).
-            Cast(Of JObject).First(Function(r) r("DiNo").ToString = "01" AndAlso CInt(r("WfReqNo")) = no)
+            Cast(Of JObject).First(Function(r) r("DiNo").ToString = dist AndAlso CInt(r("WfReqNo")) = no)
     End Function
 
     Private Shared Function StoredField(no As Integer, name As String) As String
@@ -138,7 +90,40 @@ Public Class RequestFormTests
         Assert.Equal(Request2Lines, AccountLines(req))
         Assert.Equal("FD-RESC-GOAL-FUNC-OBJT 02B02", TestApp.Run(Function() req.grdMain.Columns(3).HeaderText & " " & req.Placement1.SalarySchedule & req.Placement1.Range.Trim & req.Placement1.Step))
         Assert.True(TestApp.Run(Function() req.tsbSaveAndSubmit.Enabled))
-        CloseAll()
+        TestApp.CloseModals()
+    End Sub
+
+    <Fact>
+    Public Sub ARequestOfTheDistrictSearchedOpensWithItsGroupAndSavesToIt()
+        Dim frm = OpenPanel()
+        TestApp.Run(Sub()
+                        frm.ctlReqNewPositionFund.cboDistrict.SelectedValue = "02"
+                        frm.tsbView.PerformClick()
+                    End Sub)
+        ' Inspect with a double-click on the row of 02/1.
+        Dim g = frm.ctlReqNewPositionFund.grdMain
+        Dim req = TestApp.OpenModal(Of frmReqNewPosition)(
+            Sub()
+                g.CurrentCell = g.Rows(0).Cells(1)
+                GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(1, 0)})
+            End Sub, Function(f) f.txtReqNumber.Text <> "")
+        Assert.Equal("000000001 Science Teacher NEWPOS", TestApp.Run(Function() $"{req.txtReqNumber.Text} {req.txtPositionName.Text} {req.cboGroups.SelectedValue}"))
+        TestApp.Run(Sub() req.txtComments.Text = "Lab opens in August")
+        Assert.False(Click(req, req.tsbSave))
+        Assert.Empty(TestApp.TakeMessages())
+        TestApp.CloseModals()
+        Dim comment = Function(dist As String) String.Join(",", StoredRequest(1, dist)("HrwfAppData").Where(Function(f) f("FieldName").ToString = "$POSRQSTCOMT").Select(Function(f) f("FieldData").ToString))
+        Assert.Equal("Lab opens in August", comment("02"))
+        Assert.NotEqual("Lab opens in August", comment("01"))
+    End Sub
+
+    <Fact>
+    Public Sub PrintWritesTheFormsImage()
+        Dim frm = OpenPanel()
+        Dim req = OpenRequest(frm, frm.tsbInspect, 0)
+        Click(req, req.tsbPrintScreen)
+        Assert.Single(Directory.GetFiles(Path.Combine(TestApp.UserFolder, "temp"), "frmReqNewPosition_*.png"))
+        TestApp.CloseModals()
     End Sub
 
     <Fact>
@@ -146,7 +131,7 @@ Public Class RequestFormTests
         Dim frm = OpenPanel(Sub() File.WriteAllText(Path.Combine(TestApp.DataFolder, "security.txt"), "QPERSONNEL.HRREQ=R"))
         Dim req = OpenRequest(frm, frm.tsbInspect, 1)
         Assert.Equal("False False False False", TestApp.Run(Function() String.Join(" ", req.tsbSave.Enabled, req.tsbSaveClose.Enabled, req.tsbSaveAndSubmit.Enabled, req.tsbCopy.Enabled)))
-        CloseAll()
+        TestApp.CloseModals()
     End Sub
 
     <Fact>
@@ -157,19 +142,20 @@ Public Class RequestFormTests
         Assert.Equal(0, TestApp.Run(Function() req.grdMain.RowCount))
         Assert.Equal("26", TestApp.Run(Function() req.cboFiscalYear.Text))
         Assert.False(TestApp.Run(Function() req.tsbSaveAndSubmit.Enabled))
-        CloseAll()
+        TestApp.CloseModals()
     End Sub
 
     <Fact>
     Public Sub CopyFillsANewRequestFromTheSourceAndSavesItAsNew()
         Dim frm = OpenPanel()
-        Dim req = OpenRequest(frm, frm.tsbCopy, 1)
+        ' Copy on the panel's context menu.
+        Dim req = OpenRequest(frm, frm.ctlReqNewPositionFund.cmnuCopy, 1)
         Assert.Equal("** New **" & Request2, Fields(req))
         Assert.Equal(Request2Lines, AccountLines(req))
         Click(req, req.tsbSave)
         Assert.Equal({"New Request Number: 5"}, TestApp.TakeMessages())
         Assert.Equal("Custodian", StoredField(5, "$POSTITLE"))
-        CloseAll()
+        TestApp.CloseModals()
     End Sub
 
     <Fact>
@@ -178,8 +164,9 @@ Public Class RequestFormTests
                                 Dim file As String = Path.Combine(TestApp.DataFolder, "api", "functions.json")
                                 IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("001001", "001009"))
                             End Sub)
+        TestApp.KeepOpen.Add(GetType(frmReqNewPosition))
         TestApp.Run(Sub() frm.BeginInvoke(Sub() frm.tsbAdd.PerformClick()))
-        WaitFor(Function() TestApp.Messages.Count > 0 AndAlso Not Application.OpenForms.OfType(Of frmReqNewPosition).Any(Function(f) f.Visible))
+        TestApp.WaitFor(Function() TestApp.Messages.Count > 0 AndAlso Not Application.OpenForms.OfType(Of frmReqNewPosition).Any(Function(f) f.Visible))
         Assert.Equal({"A function record is not setup for type 001001, this program cannot be used."}, TestApp.TakeMessages())
     End Sub
 
@@ -209,7 +196,7 @@ Public Class RequestFormTests
         File.WriteAllText(accounts, seed)
         Assert.Equal("The account percentage must equal 100%.", save())
         Assert.Throws(Of InvalidOperationException)(Function() StoredRequest(5))
-        CloseAll()
+        TestApp.CloseModals()
     End Sub
 
     <Fact>
@@ -239,14 +226,14 @@ Public Class RequestFormTests
         Click(req, req.tsbSave)
         Assert.Equal({"New Request Number: 5"}, TestApp.TakeMessages())
         Assert.Equal("** New **", TestApp.Run(Function() req.txtReqNumber.Text))
-        CloseAll()
+        TestApp.CloseModals()
 
         TestApp.Run(Sub() frm.tsbView.PerformClick())
         Assert.Equal("5", TestApp.Run(Function() CStr(frm.ctlReqNewPositionFund.grdMain.GetCellValue(0, 4))))
         req = OpenRequest(frm, frm.tsbInspect, 4)
         Assert.Equal("000000005|C|ANN LEE|Music Teacher|Music program|000101|0100|000002|0030|CERTNP|01|CT - CERT|CT10|0.5000|4.00|20260817", Fields(req))
         Assert.Equal("1 100.00 01-0000-1110-1000-1100", AccountLines(req))
-        CloseAll()
+        TestApp.CloseModals()
     End Sub
 
     <Fact>
@@ -263,12 +250,12 @@ Public Class RequestFormTests
         EditCell(req, 3, 0, "01-3010-1110-1000-1100")
         Assert.False(Click(req, req.tsbSave))
         Assert.Empty(TestApp.TakeMessages())
-        CloseAll()
+        TestApp.CloseModals()
         Assert.Equal("000310", StoredField(1, "$POSJOBCODE"))
         req = OpenRequest(frm, frm.tsbInspect, 0)
         Assert.Equal("000000001|C|MARIA LOPEZ|Mathematics Teacher|Two math sections|000310|0300|000004|0030|CERTNP|01|CT - CERT|CT10|1.0000|4.00|20260801", Fields(req))
         Assert.Equal("1 100.00 01-3010-1110-1000-1100", AccountLines(req))
-        CloseAll()
+        TestApp.CloseModals()
     End Sub
 
     <Fact>
@@ -289,20 +276,35 @@ Public Class RequestFormTests
 
     ' ---- J19 copy position -----------------------------------------------------------------
 
-    <Fact>
-    Public Sub CopyPositionFillsTheChosenPositionsFields()
-        Dim frm = OpenPanel()
+    <Theory>
+    <InlineData(True)>
+    <InlineData(False)>
+    Public Sub CopyPositionFillsTheChosenPositionsFields(enhanced As Boolean)
+        Dim frm = OpenPanel(Sub() TestApp.SetPositionControl(enhanced))
         Dim req = OpenRequest(frm, frm.tsbAdd)
-        Dim pick = OpenModal(Of frmGetPosition)(Sub() req.tsbCopy.PerformClick(), Function(f) f.cboPosition.Items.Count > 0)
+        ' The picker (J26): the district's positions; Cancel leaves the form as it was.
+        Dim pick = TestApp.OpenModal(Of frmGetPosition)(Sub() req.tsbCopy.PerformClick(), Function(f) f.cboPosition.Items.Count > 0)
         TestApp.Run(Sub()
+                        Assert.Equal({"", "000001", "000002", "000003", "000004"}, pick.cboPosition.Items.Cast(Of Object).Select(Function(i) pick.cboPosition.GetItemText(i).Split(" "c)(0)).ToArray)
+                        pick.cboPosition.SelectedIndex = 3
+                        pick.btnCancel.PerformClick()
+                    End Sub)
+        TestApp.WaitFor(Function() Not pick.Visible)
+        Assert.Equal("", TestApp.Run(Function() req.txtPositionName.Text))
+        ' OK without a choice is refused; with one, the position's fields are filled in.
+        pick = TestApp.OpenModal(Of frmGetPosition)(Sub() req.tsbCopy.PerformClick(), Function(f) f.cboPosition.Items.Count > 0)
+        TestApp.Run(Sub() pick.btnOK.PerformClick())
+        Assert.Equal({"You must select a position"}, TestApp.TakeMessages())
+        TestApp.Run(Sub()
+                        Assert.True(pick.Visible)
                         pick.cboPosition.SelectedValue = "000003"
                         pick.btnOK.PerformClick()
                     End Sub)
-        WaitFor(Function() req.txtPositionName.Text <> "")
+        TestApp.WaitFor(Function() req.txtPositionName.Text <> "")
         Assert.Equal("** New **| ||Instructional Aide||000205|0200|000001|0020| |  ||CL11|0.5000|5.00|20260701", Fields(req))
         Assert.Equal("20270630|10.00|180.00|3.50|02|A|02", TestApp.Run(Function() String.Join("|", req.dtpEnd.DateOnScreen.ToString("yyyyMMdd"),
             req.txtMonthYear.Text, req.txtDaysYear.Text, req.txtHoursDay.Text, req.Placement1.SalarySchedule, req.Placement1.Range.Trim, req.Placement1.Step)))
-        CloseAll()
+        TestApp.CloseModals()
     End Sub
 
     ' ---- J20 navigation --------------------------------------------------------------------
@@ -323,7 +325,7 @@ Public Class RequestFormTests
         Assert.Equal("000000003 2 True True True True", state())
         Click(req, req.tsbFirst)
         Assert.Equal("000000001 0 False False True True", state())
-        CloseAll()
+        TestApp.CloseModals()
     End Sub
 
     ' ---- J21 sort --------------------------------------------------------------------------
@@ -337,12 +339,12 @@ Public Class RequestFormTests
         Click(req, req.tsbSortByDesc)
         Assert.Equal("Custodian (000420),Instructional Aide (000205),Principal (000310),Teacher (000101)", jobCodes())
         Assert.Equal("000000002|L|TOM WELLS|Custodian|Night custodian for the new gym|000420|0200|000001|0020|CLASNP|02|CLASS (CL)|YR12|1.0000|5.00|20260701", Fields(req))
-        CloseAll()
+        TestApp.CloseModals()
         req = OpenRequest(frm, frm.tsbInspect, 1)
         Assert.Equal("Custodian (000420),Instructional Aide (000205),Principal (000310),Teacher (000101)", jobCodes())
         Click(req, req.tsbSortByCode)
         Assert.Equal("000101 - Teacher,000205 - Instructional Aide,000310 - Principal,000420 - Custodian", jobCodes())
-        CloseAll()
+        TestApp.CloseModals()
     End Sub
 
     ' ---- J22 account lines -----------------------------------------------------------------
@@ -364,7 +366,7 @@ Public Class RequestFormTests
         Click(req, req.tsbAddRow)
         Assert.Equal({"You can only add 24 accounts."}, TestApp.TakeMessages())
         Assert.Equal(24, TestApp.Run(Function() req.grdMain.RowCount))
-        CloseAll()
+        TestApp.CloseModals()
     End Sub
 
     <Fact>
@@ -378,7 +380,7 @@ Public Class RequestFormTests
         Assert.Equal({"Account class 019999111010001100 is not a valid account for district 01, year 2026.",
                       "That pseudo-code could not be resolved.", "The amount cannot be greater than 100%."}, TestApp.TakeMessages())
         Assert.Equal("1 100.00 01-3010-1110-1000-1100", AccountLines(req))
-        CloseAll()
+        TestApp.CloseModals()
     End Sub
 
     <Fact>
@@ -395,8 +397,8 @@ Public Class RequestFormTests
                         list.SelectedItem = list.Items.Cast(Of Object).First(Function(a) a.ToString.StartsWith("01-6500-5001-1180-2100"))
                         CType(lookup.Controls.Find("btnOK", True)(0), Button).PerformClick()
                     End Sub)
-        WaitFor(Function() req.grdMain.GetCellValue(3, 0).ToString = "01-6500-5001-1180-2100")
-        CloseAll()
+        TestApp.WaitFor(Function() req.grdMain.GetCellValue(3, 0).ToString = "01-6500-5001-1180-2100")
+        TestApp.CloseModals()
     End Sub
 
     ' ---- J23 attachments, J24 close prompt -------------------------------------------------
@@ -407,11 +409,11 @@ Public Class RequestFormTests
         Dim req = OpenRequest(frm, frm.tsbAdd)
         Click(req, req.tsbAttachments)
         Assert.Equal({"The requisition must be added before attachments can be added."}, TestApp.TakeMessages())
-        CloseAll()
+        TestApp.CloseModals()
         req = OpenRequest(frm, frm.tsbInspect, 1)
         Click(req, req.tsbAttachments)
         Assert.Equal("Attachments - Request 000000002 (district 01, 2026)", TestApp.Run(Function() Application.OpenForms("frmAttachments").Text))
-        CloseAll()
+        TestApp.CloseModals()
     End Sub
 
     <Fact>

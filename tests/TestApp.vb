@@ -82,7 +82,81 @@ Friend Module TestApp
         TELTANORSystem.StandIns.StandInData.DataFolder = DataFolder
         TELTANORGlobal.TELTANORPathDataQCCUser = UserFolder
         QSSXDSProxy.ResetSettingsCache()
+        ' The security cache loads once a process: dropped so that the data copy is read.
+        MasterfileDataCache.QSSCUSTM_USERSEC256_CACHE.ClearMasterfiles()
         KeepOpen.Clear()
+    End Sub
+
+    ''' <summary>The tree node with this text, at any level.</summary>
+    Public Function FindNode(nodes As TreeNodeCollection, text As String) As TreeNode
+        For Each node As TreeNode In nodes
+            If node.Text = text Then Return node
+            Dim found As TreeNode = FindNode(node.Nodes, text)
+            If found IsNot Nothing Then Return found
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>Opens the entry of the main window's tree as a double-click on it does (on the UI thread).</summary>
+    Public Sub OpenEntry(frm As frmMain, text As String)
+        Dim node As TreeNode = FindNode(frm.treeAP.Nodes, text)
+        frm.treeAP.SelectedNode = node
+        GetType(TreeView).GetMethod("OnNodeMouseDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).
+            Invoke(frm.treeAP, {New TreeNodeMouseClickEventArgs(node, MouseButtons.Left, 2, 0, 0)})
+        Pump()
+    End Sub
+
+    ''' <summary>Fresh data (changed by prepare), the program started and "New Position Requests"
+    ''' (HR01) opened from the tree.</summary>
+    Public Function OpenPanel(Optional prepare As Action = Nothing) As frmMain
+        ResetData()
+        If prepare IsNot Nothing Then prepare()
+        Dim frm As frmMain = Start()
+        Run(Sub() OpenEntry(frm, "New Position Requests"))
+        TakeMessages()
+        Return frm
+    End Function
+
+    ''' <summary>Position control in the data copy's POSCTL security record: enhanced (parms
+    ''' starting "Y") or standard ("N").</summary>
+    Public Sub SetPositionControl(enhanced As Boolean)
+        Dim file As String = Path.Combine(DataFolder, "MF", "QSSCUSTM", "USERSEC256.dat")
+        Dim lines As String() = IO.File.ReadAllLines(file)
+        For i As Integer = 0 To lines.Length - 1
+            If lines(i).Substring(6, 8) = "POSCTL  " Then lines(i) = lines(i).Substring(0, 14) & If(enhanced, "Y", "N") & lines(i).Substring(15)
+        Next
+        IO.File.WriteAllLines(file, lines)
+    End Sub
+
+    ''' <summary>Asks found on the UI thread until it gives a value (not Nothing or False).</summary>
+    Public Function WaitFor(Of T)(found As Func(Of T)) As T
+        For i As Integer = 1 To 300
+            Dim result As T = Run(found)
+            If result IsNot Nothing AndAlso Not result.Equals(False) Then Return result
+            Thread.Sleep(50)
+        Next
+        Throw New TimeoutException("waited in vain; open: " & String.Join(",", Run(Function() Application.OpenForms.Cast(Of Form).Select(Function(f) f.Name).ToList)))
+    End Function
+
+    ''' <summary>Posts a command that opens a modal window of type T, which is left open for the
+    ''' test, and returns the window once it is ready.</summary>
+    Public Function OpenModal(Of T As Form)(command As Action, ready As Func(Of T, Boolean)) As T
+        KeepOpen.Add(GetType(T))
+        Dim before = Run(Function() Application.OpenForms.OfType(Of T).ToList)
+        Run(Sub() EntryPoint.MainForm.BeginInvoke(command))
+        Return WaitFor(Function() Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible AndAlso Not before.Contains(f) AndAlso ready(f)))
+    End Function
+
+    ''' <summary>Closes the request forms and the windows they opened, No to a save prompt.</summary>
+    Public Sub CloseModals()
+        Answers.Clear()
+        Answers.Enqueue(DialogResult.No)
+        Run(Sub()
+                For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso (TypeOf x Is frmReqNewPosition OrElse x.Name = "frmAttachments" OrElse x.Name = "GLAccountLookup")).ToList
+                    f.Close()
+                Next
+            End Sub)
+        Answers.Clear()
     End Sub
 
     Private Sub EnsureThread()

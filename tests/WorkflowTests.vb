@@ -1,28 +1,14 @@
 Imports System.IO
-Imports System.Reflection
-Imports Newtonsoft.Json
 Imports Newtonsoft.Json.Linq
-Imports TELTANORNetRestClients
-Imports TELTANORNetRestClients.DTO.HRSPay
 
 ''' <summary>The workflow view (J27) as the search panel's Show opens it.</summary>
 Public Class WorkflowTests
-    ''' <summary>Opens "New Position Requests" (HR01) from the tree and searches with status All.</summary>
-    Private Shared Function SearchAll(frm As frmMain) As uctReqNewPosition
+    ''' <summary>Fresh data (changed by prepare), the program started, "New Position Requests"
+    ''' (HR01) opened from the tree and the district's requests retrieved with status All.</summary>
+    Private Shared Function SearchAll(Optional prepare As Action = Nothing, Optional district As String = "01") As uctReqNewPosition
+        Dim ctl = TestApp.OpenPanel(prepare).ctlReqNewPositionFund
         TestApp.Run(Sub()
-                        Dim node As TreeNode = Nothing
-                        For Each g As TreeNode In frm.treeAP.Nodes
-                            For Each n As TreeNode In g.Nodes
-                                If n.Text.Trim = "New Position Requests" Then node = n
-                            Next
-                        Next
-                        frm.treeAP.SelectedNode = node
-                        frm.GetType.GetMethod("treeAP_NodeMouseDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).
-                            Invoke(frm, {frm.treeAP, New TreeNodeMouseClickEventArgs(node, MouseButtons.Left, 2, 0, 0)})
-                    End Sub)
-        TestApp.Pump()
-        Dim ctl = frm.ctlReqNewPositionFund
-        TestApp.Run(Sub()
+                        ctl.cboDistrict.SelectedValue = district
                         ctl.cboStatus.SelectedValue = "A"
                         ctl.PerformSearch()
                     End Sub)
@@ -96,26 +82,26 @@ Public Class WorkflowTests
 
     <Fact>
     Public Sub ShowListsHistoryApproversAndChangesOfAnUpdatedAndSubmittedRequest()
-        TestApp.Run(AddressOf TestApp.ResetData)
         ' Request 1's routing group (CERTNP) given eleven steps, so sequence 10 and 11 follow 9.
-        Dim groupsFile As String = Path.Combine(TestApp.DataFolder, "api", "groups.json")
-        Dim groups = JArray.Parse(IO.File.ReadAllText(groupsFile))
-        For n As Integer = 4 To 11
-            CType(groups(0)("Steps"), JArray).Add(JObject.FromObject(New With {.Seq = n, .Queue = "STEP " & n, .Rule = "ANY ONE",
-                .Members = {New With {.UserId = "U" & n, .Name = "User " & n}}}))
-        Next
-        IO.File.WriteAllText(groupsFile, groups.ToString)
-        Dim ctl = SearchAll(TestApp.Start())
+        Dim ctl = SearchAll(Sub()
+                                Dim groupsFile As String = Path.Combine(TestApp.DataFolder, "api", "groups.json")
+                                Dim groups = JArray.Parse(IO.File.ReadAllText(groupsFile))
+                                For n As Integer = 4 To 11
+                                    CType(groups(0)("Steps"), JArray).Add(JObject.FromObject(New With {.Seq = n, .Queue = "STEP " & n, .Rule = "ANY ONE",
+                                        .Members = {New With {.UserId = "U" & n, .Name = "User " & n}}}))
+                                Next
+                                IO.File.WriteAllText(groupsFile, groups.ToString)
+                            End Sub)
 
-        ' A field changed and saved as the request form saves it: the header and all app data.
+        ' A field changed in the request form (Inspect) and saved.
+        SelectRequest(ctl, 1)
+        Dim req = TestApp.OpenModal(Of frmReqNewPosition)(Sub() EntryPoint.MainForm.tsbInspect.PerformClick(), Function(f) f.txtReqNumber.Text = "000000001")
         TestApp.Run(Sub()
-                        Dim req As HrrqRequestDto = Nothing
-                        Dim rtn As HrrqRequestDto = Nothing
-                        Assert.True(New WebApiSyncCalls(Of HrrqRequestDto)().GetSingleRecord("/hrrqRequests/01/1", req, ""))
-                        Dim upd = JsonConvert.DeserializeObject(Of HrrqRequestForUpdateDto)(JsonConvert.SerializeObject(req))
-                        upd.HrwfAppData.Single(Function(f) f.FieldName.Trim = "$POSTITLE").FieldData = "ALGEBRA TEACHER"
-                        Assert.True(New WebApiSyncCalls(Of HrrqRequestDto)().UpDateSingleRecord("/hrrqrequests/01/1", rtn, "", upd))
+                        req.txtPositionName.Text = "ALGEBRA TEACHER"
+                        req.tsbSave.PerformClick()
                     End Sub)
+        TestApp.CloseModals()
+        TestApp.Run(Sub() ctl.PerformSearch())
         ' Submitted from the panel's context menu.
         SelectRequest(ctl, 1)
         TestApp.TakeMessages()
@@ -139,9 +125,25 @@ Public Class WorkflowTests
     End Sub
 
     <Fact>
+    Public Sub ShowOnARequestOfAnotherDistrictListsThatRequestsLines()
+        Dim ctl = SearchAll(district:="02")
+        Show(ctl, 2, Sub(v)
+                         Assert.Equal("HR Requests - 01 - Pelvotor Unified School Dist - TELTANOR/OASIS", v.Text)
+                         Assert.Equal("2 - Driver for the new east route", v.lblReqNo.Text)
+                         Dim l = Lines(v)
+                         AssertInOrder(l, "REQUESTOR", "STATUS", "HR OFFICE", "Authorized Approvers:", "CLANE", "SUPERINTENDENT", "MHALE")
+                         Assert.DoesNotContain(l, Function(x) x.Contains("AYOUNG"))
+
+                         v.tsbAttachments.PerformClick()
+                         Dim tool = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Name = "frmAttachments")
+                         Assert.Equal("Attachments - Request 2 (district 02, 2026)", tool.Text)
+                         tool.Close()
+                     End Sub)
+    End Sub
+
+    <Fact>
     Public Sub CheckBoxesFilterEachKindAndAreSavedOnClose()
-        TestApp.Run(AddressOf TestApp.ResetData)
-        Dim ctl = SearchAll(TestApp.Start())
+        Dim ctl = SearchAll()
         ' Each line's kind by its layout: history "01  ...", change "  Chgd By:" and "     field", approvers the rest.
         Dim kinds As Func(Of frmShowHRWF, String) =
             Function(v) String.Join(" ", {"History", "Approvers", "Changes"}.Select(Function(k) k & "=" & Lines(v).Where(
@@ -173,8 +175,7 @@ Public Class WorkflowTests
 
     <Fact>
     Public Sub NavigationReloadsFromThePanelGridAndAttachmentsAndPrintWork()
-        TestApp.Run(AddressOf TestApp.ResetData)
-        Dim ctl = SearchAll(TestApp.Start())
+        Dim ctl = SearchAll()
         Dim buttons As Func(Of frmShowHRWF, String) = Function(v) $"{v.tsbFirst.Enabled} {v.tsbPrevious.Enabled} {v.tsbNext.Enabled} {v.tsbLast.Enabled}"
         Show(ctl, 4, Sub(v)
                          Assert.Equal("True True False False", buttons(v))

@@ -1,5 +1,6 @@
 ' Stand-in for the maker's sign-in service: the session values of the signed-on user, read from
 ' the stand-in's session file (data\session.txt, lines "Key=Value"). No password, nothing to pass.
+' The open sessions are listed in data\sessions.txt (lines "SessionID|UserName").
 Imports System.IO
 
 Namespace TELTANORSystem.TELTANORNetBase
@@ -35,6 +36,7 @@ Namespace TELTANORSystem.TELTANORNetBase
             UserSite = read("UserSite")
             WEBAPIURL = read("WEBAPIURL")
             SessionID = Guid.NewGuid.ToString("N")
+            File.AppendAllLines(StandIns.DataPath("sessions.txt"), {SessionID & "|" & UserName})
             TELTANORGlobal.AddStatus(1, "Session opened for " & UserName)
         End Sub
 
@@ -42,6 +44,8 @@ Namespace TELTANORSystem.TELTANORNetBase
         Public Sub TELTANORCloseQCC()
             If SessionID = "" Then Exit Sub
             TELTANORGlobal.AddStatus(1, "Session closed for " & UserName)
+            Dim sessions As String = StandIns.DataPath("sessions.txt")
+            File.WriteAllLines(sessions, File.ReadAllLines(sessions).Where(Function(line) Not line.StartsWith(SessionID & "|")))
             SessionID = ""
         End Sub
     End Module

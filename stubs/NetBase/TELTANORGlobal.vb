@@ -109,11 +109,14 @@ Namespace TELTANORSystem.TELTANORNetBase
             frm.Show()
         End Sub
 
-        ''' <summary>The about box: the program's name and version.</summary>
+        ''' <summary>The about box: the name and version of the program that calls it.</summary>
+        <Runtime.CompilerServices.MethodImpl(Runtime.CompilerServices.MethodImplOptions.NoInlining)>
         Public Sub ShowAbout()
-            Dim frm As New Form With {.Text = "About " & Application.ProductName, .Width = 360, .Height = 160, .Name = "frmAbout"}
+            Dim program As Reflection.Assembly = Reflection.Assembly.GetCallingAssembly
+            Dim name As String = program.GetCustomAttributes(GetType(Reflection.AssemblyProductAttribute), False).Cast(Of Reflection.AssemblyProductAttribute).Single.Product
+            Dim frm As New Form With {.Text = "About " & name, .Width = 360, .Height = 160, .Name = "frmAbout"}
             frm.Controls.Add(New Label With {.Dock = DockStyle.Fill, .Name = "lblAbout", .TextAlign = ContentAlignment.MiddleCenter,
-                                             .Text = Application.ProductName & vbCrLf & "Version " & Application.ProductVersion})
+                                             .Text = name & vbCrLf & "Version " & program.GetName.Version.ToString})
             frm.Show()
         End Sub
     End Module
