@@ -79,6 +79,8 @@ Namespace TELTANORSystem.GUI.Controls
 
         Private Sub ShowFormat()
             MyBase.CustomFormat = If(_isZero, " ", _customFormat)
+            ' Mono's CustomFormat does not repaint the box: without this a blanked picker shows its old date.
+            Invalidate()
         End Sub
 
         Protected Overrides Sub OnValueChanged(ByVal eventargs As EventArgs)
