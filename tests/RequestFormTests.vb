@@ -410,7 +410,8 @@ Public Class RequestFormTests
         CloseAll()
         req = OpenRequest(frm, frm.tsbInspect, 1)
         Click(req, req.tsbAttachments)
-        Assert.Equal("Attachments - Request 000000002 (district 01, 2026)", TestApp.Run(Function() Application.OpenForms("frmAttachments").Text))
+        Assert.Equal({"Attachments - Request 000000002 (district 01, 2026)"}, TestApp.TakeMessages())
+        Assert.Null(TestApp.Run(Function() Application.OpenForms("frmAttachments")))
         CloseAll()
     End Sub
 

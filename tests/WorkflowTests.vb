@@ -193,10 +193,11 @@ Public Class WorkflowTests
                          Assert.StartsWith("4 - ", v.lblReqNo.Text)
                          Assert.Equal("True True False False", buttons(v))
 
+                         TestApp.KeepOpen.Add(GetType(frmShowHRWF))
                          v.tsbAttachments.PerformClick()
-                         Dim tool = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Name = "frmAttachments")
-                         Assert.Equal("Attachments - Request 4 (district 01, 2026)", tool.Text)
-                         tool.Close()
+                         TestApp.KeepOpen.Remove(GetType(frmShowHRWF))
+                         Assert.Equal({"Attachments - Request 4 (district 01, 2026)"}, TestApp.TakeMessages())
+                         Assert.Null(Application.OpenForms("frmAttachments"))
 
                          v.mnuPrint.PerformClick()
                      End Sub)
