@@ -93,7 +93,6 @@ Public Class MainWindowTests
                         frm.Size = New Size(900, 600)
                         CloseMainWindowSettings(frm)
                     End Sub)
-        QSSXDSProxy.ResetSettingsCache()
         frm = TestApp.Start()
         TestApp.Run(Sub()
                         Assert.False(frm.tsmSingleClick.Checked)
@@ -113,7 +112,6 @@ Public Class MainWindowTests
                         CloseMainWindowSettings(frm)
                     End Sub)
         Assert.Contains("Are you sure you want to proceed?", String.Join("", TestApp.TakeMessages()))
-        QSSXDSProxy.ResetSettingsCache()
         Assert.Equal("False", QSSXDSProxy.SettingValue("GENERAL", "frmMainSingleClick", "True"))
 
         TestApp.Run(Sub()
@@ -121,7 +119,6 @@ Public Class MainWindowTests
                         frm.tsmClearSettings.PerformClick()
                         CloseMainWindowSettings(frm)
                     End Sub)
-        QSSXDSProxy.ResetSettingsCache()
         frm = TestApp.Start()
         Assert.True(TestApp.Run(Function() frm.tsmSingleClick.Checked))
     End Sub

@@ -81,7 +81,6 @@ Friend Module TestApp
         Next
         TELTANORSystem.StandIns.StandInData.DataFolder = DataFolder
         TELTANORGlobal.TELTANORPathDataQCCUser = UserFolder
-        QSSXDSProxy.ResetSettingsCache()
         KeepOpen.Clear()
     End Sub
 
