@@ -35,13 +35,6 @@ Namespace TELTANORSystem.TELTANORNetBase
             End Set
         End Property
 
-        ''' <summary>The status log lines, oldest first.</summary>
-        Public ReadOnly Property StatusLog As List(Of String)
-            Get
-                Return _statusLog
-            End Get
-        End Property
-
         ''' <summary>A blank placeholder icon (an empty frame): the framework's icon art is not here.</summary>
         Public Function GetTELTANORIcon(name As String) As Icon
             Using bmp As New Bitmap(24, 24), g As Graphics = Graphics.FromImage(bmp)

@@ -8,12 +8,12 @@ Namespace TELTANORSystem.TELTANORNetBase
         Private Shared ReadOnly _managers As New List(Of TELTANORStatusStripManager)
         Private ReadOnly _form As Form
         Private _strip As StatusStrip
+        Private _StatusPanel As ToolStripStatusLabel
 
         Public Sub New(frm As Form)
             _form = frm
         End Sub
 
-        Public ReadOnly Property StatusPanel As ToolStripStatusLabel
         Public ReadOnly Property DataAccessModePanel As ToolStripStatusLabel
         Public ReadOnly Property ProgressbarPanel As ToolStripProgressBar
 
