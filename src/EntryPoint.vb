@@ -1,5 +1,3 @@
-Imports TELTANORSystem.TELTANORNetBase
-
 ''' <summary>
 ''' The start of the program: the session, the command line, the wait window, the Web API and the
 ''' socket connections, the masterfile cache's disk store, then the main window.

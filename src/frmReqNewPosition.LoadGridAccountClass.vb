@@ -1,5 +1,4 @@
 Imports TELTANORSystem.GUI.Controls
-Imports TELTANORSystem.TELTANORNetBase
 
 Partial Public Class frmReqNewPosition
     ''' <summary>
