@@ -412,7 +412,8 @@ Public Class RequestFormTests
         TestApp.CloseModals()
         req = OpenRequest(frm, frm.tsbInspect, 1)
         Click(req, req.tsbAttachments)
-        Assert.Equal("Attachments - Request 000000002 (district 01, 2026)", TestApp.Run(Function() Application.OpenForms("frmAttachments").Text))
+        Assert.Equal({"Attachments - Request 000000002 (district 01, 2026)"}, TestApp.TakeMessages())
+        Assert.Null(TestApp.Run(Function() Application.OpenForms("frmAttachments")))
         TestApp.CloseModals()
     End Sub
 

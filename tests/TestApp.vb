@@ -81,7 +81,6 @@ Friend Module TestApp
         Next
         TELTANORSystem.StandIns.StandInData.DataFolder = DataFolder
         TELTANORGlobal.TELTANORPathDataQCCUser = UserFolder
-        QSSXDSProxy.ResetSettingsCache()
         ' The security cache loads once a process: dropped so that the data copy is read.
         MasterfileDataCache.QSSCUSTM_USERSEC256_CACHE.ClearMasterfiles()
         KeepOpen.Clear()
@@ -147,12 +146,12 @@ Friend Module TestApp
         Return WaitFor(Function() Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible AndAlso Not before.Contains(f) AndAlso ready(f)))
     End Function
 
-    ''' <summary>Closes the request forms and the windows they opened, No to a save prompt.</summary>
+    ''' <summary>Closes the request forms and the account lookup, No to a save prompt.</summary>
     Public Sub CloseModals()
         Answers.Clear()
         Answers.Enqueue(DialogResult.No)
         Run(Sub()
-                For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso (TypeOf x Is frmReqNewPosition OrElse x.Name = "frmAttachments" OrElse x.Name = "GLAccountLookup")).ToList
+                For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso (TypeOf x Is frmReqNewPosition OrElse x.Name = "GLAccountLookup")).ToList
                     f.Close()
                 Next
             End Sub)

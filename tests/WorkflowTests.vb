@@ -134,10 +134,10 @@ Public Class WorkflowTests
                          AssertInOrder(l, "REQUESTOR", "STATUS", "HR OFFICE", "Authorized Approvers:", "CLANE", "SUPERINTENDENT", "MHALE")
                          Assert.DoesNotContain(l, Function(x) x.Contains("AYOUNG"))
 
+                         TestApp.KeepOpen.Add(GetType(frmShowHRWF))
                          v.tsbAttachments.PerformClick()
-                         Dim tool = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Name = "frmAttachments")
-                         Assert.Equal("Attachments - Request 2 (district 02, 2026)", tool.Text)
-                         tool.Close()
+                         TestApp.KeepOpen.Remove(GetType(frmShowHRWF))
+                         Assert.Equal({"Attachments - Request 2 (district 02, 2026)"}, TestApp.TakeMessages())
                      End Sub)
     End Sub
 
@@ -174,7 +174,7 @@ Public Class WorkflowTests
     End Sub
 
     <Fact>
-    Public Sub NavigationReloadsFromThePanelGridAndAttachmentsAndPrintWork()
+    Public Sub NavigationReloadsFromThePanelGridAndPrintWorks()
         Dim ctl = SearchAll()
         Dim buttons As Func(Of frmShowHRWF, String) = Function(v) $"{v.tsbFirst.Enabled} {v.tsbPrevious.Enabled} {v.tsbNext.Enabled} {v.tsbLast.Enabled}"
         Show(ctl, 4, Sub(v)
@@ -193,11 +193,6 @@ Public Class WorkflowTests
                          v.tsbLast.PerformClick()
                          Assert.StartsWith("4 - ", v.lblReqNo.Text)
                          Assert.Equal("True True False False", buttons(v))
-
-                         v.tsbAttachments.PerformClick()
-                         Dim tool = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Name = "frmAttachments")
-                         Assert.Equal("Attachments - Request 4 (district 01, 2026)", tool.Text)
-                         tool.Close()
 
                          v.mnuPrint.PerformClick()
                      End Sub)
