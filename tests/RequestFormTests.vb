@@ -73,8 +73,8 @@ Public Class RequestFormTests
             Cast(Of JObject).First(Function(r) r("DiNo").ToString = dist AndAlso CInt(r("WfReqNo")) = no)
     End Function
 
-    Private Shared Function StoredField(no As Integer, name As String) As String
-        Return String.Join(",", StoredRequest(no)("HrwfAppData").Where(Function(f) f("FieldName").ToString = name).Select(Function(f) f("FieldData").ToString))
+    Private Shared Function StoredField(no As Integer, name As String, Optional dist As String = "01") As String
+        Return String.Join(",", StoredRequest(no, dist)("HrwfAppData").Where(Function(f) f("FieldName").ToString = name).Select(Function(f) f("FieldData").ToString))
     End Function
 
     Private Const Request2 As String = "|L|TOM WELLS|Custodian|Night custodian for the new gym|000420|0200|000001|0020|CLASNP|02|CL - CLASS|YR12|1.0000|5.00|20260701"
@@ -112,9 +112,8 @@ Public Class RequestFormTests
         Assert.False(Click(req, req.tsbSave))
         Assert.Empty(TestApp.TakeMessages())
         TestApp.CloseModals()
-        Dim comment = Function(dist As String) String.Join(",", StoredRequest(1, dist)("HrwfAppData").Where(Function(f) f("FieldName").ToString = "$POSRQSTCOMT").Select(Function(f) f("FieldData").ToString))
-        Assert.Equal("Lab opens in August", comment("02"))
-        Assert.NotEqual("Lab opens in August", comment("01"))
+        Assert.Equal("Lab opens in August", StoredField(1, "$POSRQSTCOMT", "02"))
+        Assert.NotEqual("Lab opens in August", StoredField(1, "$POSRQSTCOMT"))
     End Sub
 
     <Fact>
