@@ -146,7 +146,7 @@ Public Class frmMain
     Shared linkNodes() As LinkNode = Nothing
     ''' <summary>
     ''' Each string from the service becomes one node via LinkNode.FromString. If the call fails or
-    ''' returns no list, the error is swallowed and the previous shared array is returned, which is
+    ''' returns no list, the error is shown and the previous shared array is returned, which is
     ''' Nothing on a first call. That leaves the tree empty.
     ''' </summary>
     Public Function GetLinkNodes() As LinkNode()
@@ -155,6 +155,7 @@ Public Class frmMain
             Dim linkData As List(Of String) = Nothing
             Dim syncApiCalls As New WebApiSyncCalls(Of String)
             Dim res = syncApiCalls.GetListOfRecords("/HrrqMetaData", linkData, errorMessage)
+            If Not res Then Throw New Exception(errorMessage)
 
             Dim idx As Integer = -1
             For Each nnn As String In linkData
@@ -163,6 +164,7 @@ Public Class frmMain
                 linkNodes(idx) = LinkNode.FromString(nnn)
             Next
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, ApplicationFriendlyName)
         End Try
         Return linkNodes
     End Function
@@ -486,8 +488,8 @@ Public Class frmMain
 
     ''' <summary>
     ''' Only HR01 nodes enable anything; a null node, any other ID or access flag X disables every
-    ''' action. Flag R turns off Add and Copy. Any other flag turns on Add, and makes Inspect and
-    ''' Copy follow whether the grid has an entry.
+    ''' action. Flag R turns off Add and Copy, and makes Inspect follow whether the grid has an
+    ''' entry. Any other flag turns on Add, and makes Inspect and Copy follow the grid too.
     ''' </summary>
     Private Sub EnableDisableFields(ByVal currentNode As LinkNode)
         Dim enable As Boolean = False
@@ -501,6 +503,8 @@ Public Class frmMain
                         tsmAdd.Enabled = False
                         tsbCopy.Enabled = False
                         tsmCopy.Enabled = False
+                        tsmInspect.Enabled = ctlReqNewPositionFund.GridHasEntry
+                        tsbInspect.Enabled = ctlReqNewPositionFund.GridHasEntry
                     Else
                         tsbAdd.Enabled = True
                         tsmAdd.Enabled = True

@@ -29,12 +29,12 @@ Public Class frmWait
 
 #Region "Event Handlers"
     ''' <summary>
-    ''' Closing is always cancelled and the form is hidden instead, so the same instance is shown
-    ''' again.
+    ''' Closing by the user or the code is cancelled and the form is hidden instead, so the same
+    ''' instance is shown again; application exit and shutdown close it.
     ''' </summary>
     Private Sub frmWait_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Me.Visible = False
-        e.Cancel = True
+        e.Cancel = (e.CloseReason = CloseReason.UserClosing)
     End Sub
     Private Sub frmWait_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         Me.picMessage.Invalidate()
@@ -52,11 +52,14 @@ Public Class frmWait
         Dim gPath As New Drawing2D.GraphicsPath
 
         ' Drawn as a bold 14-unit text path centered in picMessage.
-        gPath.AddString(_waitMessage, Me.Font.FontFamily, CInt(FontStyle.Bold), 14, picMessage.ClientRectangle, format)
+        gPath.AddString(If(_waitMessage, ""), Me.Font.FontFamily, CInt(FontStyle.Bold), 14, picMessage.ClientRectangle, format)
 
         Application.DoEvents()
 
         e.Graphics.FillPath(myBrush, gPath)
+        myBrush.Dispose()
+        format.Dispose()
+        gPath.Dispose()
     End Sub
 
 
@@ -80,9 +83,8 @@ Public Class frmWait
     End Sub
     Private Sub frmWait_VisibleChanged(sender As Object, e As EventArgs) Handles MyBase.VisibleChanged
         If Me.Visible Then
-            ' Runs on every showing. RunWorkerAsync throws if the worker is still busy from an
-            ' earlier showing.
-            BW.RunWorkerAsync()
+            ' Runs on every showing, unless the worker is still busy from an earlier showing.
+            If Not BW.IsBusy Then BW.RunWorkerAsync()
         End If
     End Sub
 

@@ -30,7 +30,17 @@ Public Class MainWindowTests
                     End Sub)
         Dim frm As frmMain = EntryPoint.MainForm
         TestApp.Run(Sub()
-                        Assert.False(PELVOTOR.My.MyProject.Forms.frmWait.Visible)
+                        Dim wait As frmWait = PELVOTOR.My.MyProject.Forms.frmWait
+                        Assert.False(wait.Visible)
+                        ' Only the user's or the code's close is turned into hiding; a shutdown closes it.
+                        Dim shutdown As New FormClosingEventArgs(CloseReason.WindowsShutDown, False)
+                        GetType(Form).GetMethod("OnFormClosing", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(wait, {shutdown})
+                        Assert.False(shutdown.Cancel)
+                        ' A message never set paints nothing.
+                        frmWait.WaitMessage = Nothing
+                        Using canvas As New Bitmap(10, 10), g As Graphics = Graphics.FromImage(canvas)
+                            GetType(Control).GetMethod("OnPaint", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(wait.picMessage, {New PaintEventArgs(g, wait.picMessage.ClientRectangle)})
+                        End Using
                         Assert.Equal("HR Requisitions - 01 - Pelvotor Unified School Dist - TELTANOR/OASIS", frm.Text)
                         Assert.Equal("", frm.Controls.OfType(Of StatusStrip).Single.Items(0).Text)
                         Assert.False(frm.tsbView.Enabled OrElse frm.tsbAdd.Enabled OrElse frm.tsbGridOutput.Enabled)
