@@ -188,12 +188,13 @@ Partial Public Class frmReqNewPosition
 
             End Try
 
-            ' LoadPosition receives the chosen position number through PositionSelected. Any error
-            ' opening the picker is dropped without a message.
+            ' LoadPosition receives the chosen position number through PositionSelected. An error
+            ' opening the picker is shown in a message.
             AddHandler GetPos.PositionSelected, AddressOf LoadPosition
             GetPos.ShowDialog()
+            GetPos.Dispose()
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, _holdScreenName)
         End Try
 
     End Sub
@@ -205,7 +206,7 @@ Partial Public Class frmReqNewPosition
     Private Sub LoadPosition(ByVal PositionNumber As String)
 
         ' An exception stops the copy partway. Fields already assigned keep their new values and
-        ' nothing is reported.
+        ' the error is shown in a message.
         Try
 
             ' The two branches read different position tables but fill the same fields in the same
@@ -301,7 +302,7 @@ Partial Public Class frmReqNewPosition
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, _holdScreenName)
         End Try
 
 

@@ -278,6 +278,7 @@ Partial Public Class frmReqNewPosition
             Dim lookupData As AttachmentLookupdata = Nothing
             lookupData = AttachmentsManager.GetAttachmentsList(docType, UserDI, UserYR, ReqNo)
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, _holdScreenName)
         End Try
     End Sub
 

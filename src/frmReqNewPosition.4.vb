@@ -477,11 +477,13 @@ Partial Public Class frmReqNewPosition
             Dim apiCall As New TELTANORNetRestClients.WebApiSyncCalls(Of TELTANORNetRestClients.DTO.HRSPay.HrrqRequestDto)
             Dim blnSuccess = apiCall.GetSingleRecord($"/hrrqRequests/{_CurrentDist}/{strReqNumber}", _CurrentRecord, strErrorMsg)
 
-            ' If the request is not found, _CurrentRecord stays Nothing and the form is left
-            ' cleared with defaults.
+            ' If the request is not found, _CurrentRecord stays Nothing, the service's message is
+            ' shown and the form is left cleared with defaults.
             If Not IsNothing(_CurrentRecord) Then
                 LoadData(_CurrentRecord)
                 EnableDisableFields()
+            Else
+                MsgBox(strErrorMsg, MsgBoxStyle.OkOnly, _holdScreenName)
             End If
         Else
             If _CopyRequest Then
@@ -495,10 +497,12 @@ Partial Public Class frmReqNewPosition
                     LoadData(_CurrentRecord)
                     ' After the copied fields are loaded, the copy flag and record are cleared so
                     ' the form saves as a new request. A second GetData will not copy again. If
-                    ' the fetch fails, _CopyRequest stays True.
+                    ' the fetch fails, its message is shown and _CopyRequest stays True.
                     _CopyRequest = False
                     _CurrentRecord = Nothing
                     EnableDisableFields()
+                Else
+                    MsgBox(strErrorMsg, MsgBoxStyle.OkOnly, _holdScreenName)
                 End If
             Else
                 'Set the new request number

@@ -136,14 +136,14 @@ Partial Public Class frmReqNewPosition
 
             Next
 
-            ' An error earlier in this method ends the load silently, and the grid is then not
-            ' rebound.
+            ' An error earlier in this method ends the load with its message, and the grid is then
+            ' not rebound.
             _AccountsBindingSource.DataSource = _Account_DataTable
             grdMain.DataSource = _AccountsBindingSource
             grdMain.ReadOnly = False
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, _holdScreenName)
         End Try
 
 

@@ -77,6 +77,7 @@ Partial Public Class frmReqNewPosition
                 ReturnStatus = True
             Else
                 SetFormDisplayStatus(Me, ErrMsg)
+                MsgBox(ErrMsg, MsgBoxStyle.OkOnly, _holdScreenName)
                 ReturnStatus = False
             End If
         End If
@@ -159,9 +160,12 @@ Partial Public Class frmReqNewPosition
                 ReturnStatus = True
             Else
                 SetFormDisplayStatus(Me, ErrMsg)
+                MsgBox(ErrMsg, MsgBoxStyle.OkOnly, _holdScreenName)
                 ReturnStatus = False
             End If
         End If
+        ' A failed add or update keeps the user's edits: the form stays dirty and is not reloaded.
+        If Not ReturnStatus Then Return False
         _IsDirty = False
         ' The reload and field refresh happen only when the form stays open. When it is closing,
         ' they are skipped.

@@ -1415,7 +1415,7 @@ Partial Class frmReqNewPosition
         Me.txtDaysWeek.HideSelection = False
         Me.txtDaysWeek.Lines = False
         Me.txtDaysWeek.Location = New System.Drawing.Point(523, 266)
-        Me.txtDaysWeek.MaxAmount = 12.0R
+        Me.txtDaysWeek.MaxAmount = 7.0R
         Me.txtDaysWeek.MinAmount = 0.0R
         Me.txtDaysWeek.Name = "txtDaysWeek"
         Me.txtDaysWeek.ScrollBars = False

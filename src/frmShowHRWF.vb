@@ -163,7 +163,7 @@ Public Class frmShowHRWF
         Dim selSeries As String
         Dim selSourceId As String
 
-        ' Any error while opening attachments is ignored and the form stays as it is.
+        ' Any error while opening attachments is shown in a message and the form stays as it is.
         Try
 
             selRequestNumber = DirectCast(_Parent, uctReqNewPosition).SelectedRequestNumber
@@ -186,6 +186,7 @@ Public Class frmShowHRWF
             attLookupData = AttachmentsManager.GetAttachmentsList(thp, selSourceId, selAttYear, selRequestNumber)
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
     End Sub

@@ -510,6 +510,7 @@ Public Class uctReqNewPosition
                 Me.Invoke(Sub()
                               MsgBox("Record not found.")
                           End Sub)
+                Exit Sub
             End If
             ' Every header field is copied from the fetched record and only Status and
             ' ChangeUserId are replaced, so the update sends the rest of the header back
@@ -757,6 +758,7 @@ Public Class uctReqNewPosition
 
         ' LoadData clears the grid before filling it, so a Nothing result leaves the grid empty.
         LoadData(returnRecords)
+        If Not success Then MsgBox("Search Failed: " & returnMessage)
     End Sub
 
     Private Sub LoadData(ByVal Records As List(Of DTO.HRSPay.HRRQAddPosRqSearchResultsDto))

@@ -826,8 +826,10 @@ Public Class uctlPlacement
             Dim dtCellValues As DataTable = MasterfileDataCache.PERPAY_D_PC_CELL_VALUE_CACHE.GetAllForDistrictYear(_District, _FiscalYear)
             Try
 
+                ' A stored step may lack the leading zero that the step list adds ("3" listed as
+                ' "03"), so both forms match.
                 Dim rowFilter As String = _
-                                      "PstStepC = '" & currStep & "' AND " & _
+                                      "PstStepC IN ('" & currStep & "', '" & currStep.TrimStart("0"c) & "') AND " & _
                                       "PstDiNo = '" & _District & "' AND " & _
                                       "PstYrNo = '" & _FiscalYear & "' AND " & _
                                       "PstSsNo = '" & SS & "' AND " & _
@@ -1049,8 +1051,10 @@ Public Class uctlPlacement
             Dim dtCellValues As DataTable = MasterfileDataCache.PERPAY_D_PC_CELL_VALUE_CACHE.GetAllForDistrictYear(_District, _FiscalYear)
             Try
 
+                ' A stored step may lack the leading zero that the step list adds ("3" listed as
+                ' "03"), so both forms match.
                 Dim rowFilter As String = _
-                                      "PstStepC = '" & currStep & "' AND " & _
+                                      "PstStepC IN ('" & currStep & "', '" & currStep.TrimStart("0"c) & "') AND " & _
                                       "PstDiNo = '" & _District & "' AND " & _
                                       "PstYrNo = '" & _FiscalYear & "' AND " & _
                                       "PstSsNo = '" & SS & "' AND " & _
@@ -1079,8 +1083,13 @@ Public Class uctlPlacement
                                   (_District, _FiscalYear, SS, currRange, "00")
             Dim Strelement As Double = 0.0
 
-            ' Step "03" reads Amount(2).
-            Strelement = SchedData.Amount(CInt(currStep) - 1)
+            ' Step "03" reads Amount(2). No step ("00") or no matrix record leaves no amount to
+            ' check, so the step passes, as a step with no cell row does in Enhanced mode.
+            Try
+                Strelement = SchedData.Amount(CInt(currStep) - 1)
+            Catch ex As Exception
+                Return True
+            End Try
             If Strelement = 0.0 Then
                 Return False
             End If

@@ -68,6 +68,8 @@ Public Class PlacementTests
                 Assert.Equal({"", "02 - 19.40", "03 - 20.30"}, Texts(p.cboPlacementStep))
                 p.Step = "01"
                 Assert.Equal("00", p.Step)
+                ' No step chosen leaves no amount to check.
+                Assert.True(p.ValidateStep(p.Step))
             End Sub)
     End Sub
 

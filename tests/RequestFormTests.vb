@@ -77,6 +77,14 @@ Public Class RequestFormTests
         Return String.Join(",", StoredRequest(no, dist)("HrwfAppData").Where(Function(f) f("FieldName").ToString = name).Select(Function(f) f("FieldData").ToString))
     End Function
 
+    ''' <summary>Changes request 01/1 in the service's store.</summary>
+    Private Shared Sub ChangeRequest1(change As Action(Of JObject))
+        Dim file As String = Path.Combine(TestApp.DataFolder, "api", "requests.json")
+        Dim all = JArray.Parse(IO.File.ReadAllText(file))
+        change(all.Cast(Of JObject).First(Function(r) r("DiNo").ToString = "01" AndAlso CInt(r("WfReqNo")) = 1))
+        IO.File.WriteAllText(file, all.ToString)
+    End Sub
+
     Private Const Request2 As String = "|L|TOM WELLS|Custodian|Night custodian for the new gym|000420|0200|000001|0020|CLASNP|02|CL - CLASS|YR12|1.0000|5.00|20260701"
     Private Const Request2Lines As String = "1 60.00 01-0000-0000-2700-2400; 2 40.00 01-0000-0000-7200-2400"
 
@@ -154,6 +162,16 @@ Public Class RequestFormTests
         Click(req, req.tsbSave)
         Assert.Equal({"New Request Number: 5"}, TestApp.TakeMessages())
         Assert.Equal("Custodian", StoredField(5, "$POSTITLE"))
+        TestApp.CloseModals()
+    End Sub
+
+    <Fact>
+    Public Sub AnErrorWhileLoadingTheRequestIsTold()
+        ' Request 1's comment comes back from the service as null.
+        Dim frm = OpenPanel(Sub() ChangeRequest1(Sub(req1) req1("HrwfAppData").Where(Function(f) f("FieldName").ToString = "$POSRQSTCOMT").Single()("FieldData") = JValue.CreateNull()))
+        OpenRequest(frm, frm.tsbInspect, 0)
+        TestApp.WaitFor(Function() TestApp.Messages.Count > 0)
+        Assert.StartsWith("Object reference not set to an instance of an object", Assert.Single(TestApp.TakeMessages()))
         TestApp.CloseModals()
     End Sub
 
@@ -271,6 +289,22 @@ Public Class RequestFormTests
         Assert.Equal("Speech therapist, two schools", StoredRequest(3)("Descr").ToString)
         Assert.Equal("O", StoredRequest(3)("Status").ToString)
         Assert.Empty(TestApp.TakeMessages())
+    End Sub
+
+    <Fact>
+    Public Sub AFailedUpdateIsToldAndKeepsTheEdits()
+        Dim frm = OpenPanel()
+        Dim req = OpenRequest(frm, frm.tsbInspect, 0)
+        TestApp.Run(Sub() req.txtDescription.Text = "Two math sections")
+        EditCell(req, 3, 0, "01-3010-1110-1000-1100")
+        ' Request 1 is gone from the service before the save.
+        ChangeRequest1(Sub(req1) req1.Remove())
+        Assert.False(Click(req, req.tsbSave))
+        Assert.Equal({"404 Not Found: PUT /hrrqrequests/01/000000001"}, TestApp.TakeMessages())
+        Assert.Equal("Two math sections", TestApp.Run(Function() req.txtDescription.Text))
+        TestApp.Answers.Enqueue(DialogResult.No)
+        Assert.True(Click(req, req.tsbExit))
+        Assert.Equal({"You have unsaved changes on this item. Do you want to save them before closing?"}, TestApp.TakeMessages())
     End Sub
 
     ' ---- J19 copy position -----------------------------------------------------------------
