@@ -868,6 +868,7 @@ Public Class MasterfileRecordBase
     End Function
     Public Function ParseMultiple(str() As String) As MasterfileRecordBase()
         If str Is Nothing Then Return Nothing
+        If Me.Value Is Nothing Then Return Nothing
 
         Dim splits As String() = SplitRecords(str, Size)
         If splits Is Nothing Then Return Nothing
@@ -902,6 +903,7 @@ Public Class MasterfileRecordBase
 
 #Region " IEquatable "
     Public Overloads Function Equals(other As MasterfileRecordBase) As Boolean Implements IEquatable(Of MasterfileRecordBase).Equals
+        If other Is Nothing Then Return False
         Dim thisDBR As String = Me.DatabaseName & "." & Me.RecordName & "." & Me.Key
         Dim otherDBR As String = other.DatabaseName & "." & other.RecordName & "." & other.Key
 
@@ -910,6 +912,7 @@ Public Class MasterfileRecordBase
 
     Public Overloads Shared Operator =(this As MasterfileRecordBase,
                                        other As MasterfileRecordBase) As Boolean
+        If this Is Nothing Then Return other Is Nothing
         Return this.Equals(other)
     End Operator
 

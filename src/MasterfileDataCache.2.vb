@@ -46,7 +46,7 @@ Partial Public NotInheritable Class MasterfileDataCache
             dll = Nothing
             Try
                 If String.IsNullOrEmpty(str) Then Return dll
-                Call str.PadRight(RecordSize)
+                str = str.PadRight(RecordSize)
                 dll = UninitializedTypedDLLObjectInterface.StringToObject(str, GetServerDataType())
             Catch ex As Exception
 
@@ -349,9 +349,10 @@ Partial Public NotInheritable Class MasterfileDataCache
             MFSCB.SuppressStatus = True
             Dim str As String = ""
             Try
-                ' The request is a fixed 89-character string. The two-digit district goes in
-                ' columns 81-82 and the two-digit year in columns 87-88.
-                str = str.PadRight(89, " ")
+                ' The request is a fixed 108-character string. The two-digit district goes in
+                ' columns 81-82, the two-digit year in columns 87-88 and the additional
+                ' parameters in columns 89-108.
+                str = str.PadRight(108, " ")
                 If _mySingleton.TypeOfMasterfile = MasterfileType.DistrictDriven Then
                     If District.Length Then
                         If District.Length = 3 Then
@@ -406,7 +407,13 @@ Partial Public NotInheritable Class MasterfileDataCache
 
             Dim ti As New ServerTaskInfo("QQCC", "QCC", "XDS")
             With MFSocketProxy
-                .SendCommand(ti, New ServerCommandInfo(ti, "05", "01", "00", "Y", str, DatabaseName, RecordName, 0, 0))
+                Try
+                    .SendCommand(ti, New ServerCommandInfo(ti, "05", "01", "00", "Y", str, DatabaseName, RecordName, 0, 0))
+                Catch ex As Exception
+                    ' A failed send ends the request as a timeout does, and the caller sees the error.
+                    HandleMasterFileTimeout(Nothing)
+                    Throw
+                End Try
             End With
             ' This blocks until status "03", "04", an unknown status or the timeout handler clears
             ' _IsProcessing. Statuses "00" and "01" keep it set.

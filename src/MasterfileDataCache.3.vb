@@ -134,6 +134,7 @@ Partial Public NotInheritable Class MasterfileDataCache
         ''' </summary>
         Protected Overrides Function GetRecordsFromDatabase() As DataTable
             Dim dt As DataTable = Nothing
+            Dim codeTable As DataTable = Nothing
             'we can get everthing
             Try
                 Dim tt As Type = GetType(K)
@@ -143,10 +144,9 @@ Partial Public NotInheritable Class MasterfileDataCache
 
                 Dim sKey As String = MasterfileDataCache.GetAllKey
 
-                Dim codeTable As DataTable = MasterfileDataCache.GetStructureAsDataTableExpanded(t, sKey)
-                ' The table is added before the records are read. If the read throws, the key
-                ' stays present and later calls use the partly filled table instead of reading
-                ' again.
+                codeTable = MasterfileDataCache.GetStructureAsDataTableExpanded(t, sKey)
+                ' The table is added before the records are read. If the read throws, the table
+                ' is removed again, so later calls read again.
                 _internalDS.Tables.Add(codeTable)
 
                 Dim msg As String = ("Masterfile Data Cache Start Get: " & tt.Name)
@@ -160,6 +160,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                 TELTANORSystem.TELTANORNetBase.TELTANORGlobal.AddStatus(TELTANORSystem.TELTANORNetBase.TELTANORStatusCategoryEnum.Performance, msg)
             Catch ex As Exception
                 'bury it
+                If _internalDS.Tables.CanRemove(codeTable) Then _internalDS.Tables.Remove(codeTable)
             End Try
             Return dt
         End Function
@@ -659,6 +660,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                 'bury it
             End Try
 
+            Dim codeTable As DataTable = Nothing
             Try
                 Dim tt As Type = GetType(K)
                 ' K needs a public constructor taking one String. Without it, CreateInstance
@@ -673,11 +675,10 @@ Partial Public NotInheritable Class MasterfileDataCache
                     sKey = GetAllKey() 'so get the all structure instead of just the district
                 End If
 
-                Dim codeTable As DataTable = MasterfileDataCache.GetStructureAsDataTableExpanded(t, sKey)
+                codeTable = MasterfileDataCache.GetStructureAsDataTableExpanded(t, sKey)
 
-                ' The table is added before the records are read. If the read throws, the key is
-                ' already present, and later lookups use whatever the table holds instead of
-                ' reading again.
+                ' The table is added before the records are read. If the read throws, the table
+                ' is removed again, so later lookups read again.
                 _internalDS.Tables.Add(codeTable)
 
                 Dim msg As String = ("Masterfile Data Cache Start Get: " & tt.Name & " for district: " & dist)
@@ -690,6 +691,7 @@ Partial Public NotInheritable Class MasterfileDataCache
 
             Catch ex As Exception
                 'bury it
+                If _internalDS.Tables.CanRemove(codeTable) Then _internalDS.Tables.Remove(codeTable)
             End Try
             Return dt
         End Function

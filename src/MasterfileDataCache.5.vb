@@ -517,7 +517,7 @@ Partial Public NotInheritable Class MasterfileDataCache
             End Try
 
             Dim rv As DataTable = Nothing
-            
+            Dim structureTable As DataTable = Nothing
             Try
                 Dim retrieverType As Type = GetType(K)
 
@@ -530,7 +530,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                 If GettingAllMasterfiles Then
                     key = GetAllKey()
                 End If
-                Dim structureTable As DataTable = GetStructureAsDataTableExpanded(cacheUtilinstance, key)
+                structureTable = GetStructureAsDataTableExpanded(cacheUtilinstance, key)
                 ' Callers read the result through Tables(key), not through the return value. This
                 ' table must therefore be added under the same key they compute, and it is added
                 ' before the records are fetched.
@@ -555,6 +555,7 @@ Partial Public NotInheritable Class MasterfileDataCache
             Catch ex As Exception
                 'Assume you can just continue just fine, and let it try again next time
                 'just fail silently, to Not disturb the client, if the cache can't Get primed
+                If _internalDS.Tables.CanRemove(structureTable) Then _internalDS.Tables.Remove(structureTable)
             End Try
 
             Return rv

@@ -118,6 +118,7 @@ Partial Public NotInheritable Class MasterfileDataCache
 
             End Try
 
+            Dim dtStruct As DataTable = Nothing
             Try
 
 
@@ -127,7 +128,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                 If GettingAllMasterfiles Then
                     strKey = GetAllKey()
                 End If
-                Dim dtStruct As DataTable = GetStructureAsDataTableExpanded(myInstance, strKey)
+                dtStruct = GetStructureAsDataTableExpanded(myInstance, strKey)
                 _internalDS.Tables.Add(dtStruct)
                 Dim SynchronizingMessage As String = "Masterfile Data Cache Start Get: " & GetType(K).Name & " for year: " & year
                 TELTANORGlobal.AddStatus(5, SynchronizingMessage)
@@ -137,7 +138,8 @@ Partial Public NotInheritable Class MasterfileDataCache
                 SynchronizingMessage = String.Concat("Masterfile Data Cache End Get: " & GetType(K).Name & "*************************", TimeSpan.FromMilliseconds(sw.ElapsedMilliseconds).ToString)
                 TELTANORGlobal.AddStatus(5, SynchronizingMessage)
             Catch ex As Exception
-
+                'not kept, so the next call reads again
+                If _internalDS.Tables.CanRemove(dtStruct) Then _internalDS.Tables.Remove(dtStruct)
             End Try
             Return myDT
 
@@ -460,7 +462,7 @@ Partial Public NotInheritable Class MasterfileDataCache
             DES.Key = MD5Hash(key)
             DES.Mode = CipherMode.ECB
 
-            Dim Buffer As Byte() = Encoding.ASCII.GetBytes(stringToEncrypt)
+            Dim Buffer As Byte() = Encoding.UTF8.GetBytes(stringToEncrypt)
             Return Convert.ToBase64String(DES.CreateEncryptor().TransformFinalBlock(Buffer, 0, Buffer.Length))
 
         End Function
@@ -476,7 +478,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                 DES.Mode = CipherMode.ECB
 
                 Dim Buffer As Byte() = Convert.FromBase64String(encryptedString)
-                myVal = Encoding.ASCII.GetString(DES.CreateDecryptor().TransformFinalBlock(Buffer, 0, Buffer.Length))
+                myVal = Encoding.UTF8.GetString(DES.CreateDecryptor().TransformFinalBlock(Buffer, 0, Buffer.Length))
             Catch ex As Exception
                 myVal = Nothing
             End Try

@@ -723,6 +723,7 @@ Partial Public NotInheritable Class MasterfileDataCache
 				End If
 			Catch ex As Exception
 			End Try
+			Dim xtra As DataTable = Nothing
 			Try
 				Dim t As Type = GetType(PERPAY.D_PC_SCHEDULE)
 				Dim masterfileRetriever As IMasterfileRetriever _
@@ -734,11 +735,13 @@ Partial Public NotInheritable Class MasterfileDataCache
 				If GettingAllMasterfiles Then
 					newDTKey = GetAllKey()
 				End If
-				Dim xtra As DataTable = GetStructureAsDataTableExpanded(masterfileRetriever _
+				xtra = GetStructureAsDataTableExpanded(masterfileRetriever _
 				, newDTKey)
 				Me._internalDS.Tables.Add(xtra)
 				returnDT = GetScheduleRecords(dist, year, xtra)
 			Catch ex As Exception
+				'not kept, so the next call reads again
+				If Me._internalDS.Tables.CanRemove(xtra) Then Me._internalDS.Tables.Remove(xtra)
 			End Try
 			Return returnDT
 		End Function
@@ -759,10 +762,10 @@ Partial Public NotInheritable Class MasterfileDataCache
 			Dim args As String = ""
 			Try
 
-				' The request argument is a fixed-width string of 89 spaces. District goes in
-				' positions 81-82 and year in 87-88. For example, District "123" writes "23",
-				' District "5" writes "05", and Year "2024" writes "24".
-				args = args.PadRight(89, " "c)
+				' The request argument is a fixed-width string of 90 spaces. District goes in
+				' positions 81-82, year in 87-88 and the sequence in 89-90. For example,
+				' District "123" writes "23", District "5" writes "05", and Year "2024" writes "24".
+				args = args.PadRight(90, " "c)
 
 				If (_mySingleton.TypeOfMasterfile = MasterfileType.DistrictDriven) Then
 					If (District.Length = 3) Then
@@ -812,11 +815,16 @@ Partial Public NotInheritable Class MasterfileDataCache
 			Dim mn As String = GetType(TELTANORSystem.Databases.PERPAY.D_PC_SCHEDULE).Name
 			Dim srcServer As New ServerTaskInfo("QQCC", "QCC", "XDS")
 			With MFSocketProxy
-
-				.SendCommand(srcServer _
-									, New ServerCommandInfo(srcServer, "05", "01", "00", "Y", args _
-									, dn, mn _
-									, 0, 0))
+				Try
+					.SendCommand(srcServer _
+										, New ServerCommandInfo(srcServer, "05", "01", "00", "Y", args _
+										, dn, mn _
+										, 0, 0))
+				Catch ex As Exception
+					' A failed send ends the request as a timeout does, and the caller sees the error.
+					HandleScheduleTimeout(Nothing)
+					Throw
+				End Try
 			End With
 
 			' Nothing in this method clears _IsProcessing, so this wait ends only when

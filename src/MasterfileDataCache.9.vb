@@ -220,6 +220,7 @@ Partial Public NotInheritable Class MasterfileDataCache
             Catch ex As Exception
 
             End Try
+            Dim scheduleTable As DataTable = Nothing
             Try
                 Dim t As Type = GetType(PERPAY.D_PC_SCHEDULE)
                 Dim rTrvr As IMasterfileRetriever = DirectCast(Activator.CreateInstance(t, String.Empty), IMasterfileRetriever)
@@ -228,12 +229,13 @@ Partial Public NotInheritable Class MasterfileDataCache
                 ' When all masterfiles are being loaded, the new table is named with the all key
                 ' instead of the district/year key.
                 If GettingAllMasterfiles = True Then strExpand = GetAllKey()
-                Dim newTable As DataTable = GetStructureAsDataTableExpanded(rTrvr, strExpand)
-                _internalDS.Tables.Add(newTable)
-                resultDT = GetScheduleRecords(dist, year, newTable)
+                scheduleTable = GetStructureAsDataTableExpanded(rTrvr, strExpand)
+                _internalDS.Tables.Add(scheduleTable)
+                resultDT = GetScheduleRecords(dist, year, scheduleTable)
 
             Catch ex As Exception
-
+                'not kept, so the next call reads again
+                If _internalDS.Tables.CanRemove(scheduleTable) Then _internalDS.Tables.Remove(scheduleTable)
             End Try
             Return resultDT
         End Function
@@ -255,9 +257,9 @@ Partial Public NotInheritable Class MasterfileDataCache
 
             Dim newModelNumber As String = ""
             Try
-                ' The request key is 89 blanks. Mid is 1-based. The district goes in positions
-                ' 81-82 and the year in 87-88.
-                newModelNumber = newModelNumber.PadRight(89, " "c)
+                ' The request key is 90 blanks. Mid is 1-based. The district goes in positions
+                ' 81-82, the year in 87-88 and the sequence in 89-90.
+                newModelNumber = newModelNumber.PadRight(90, " "c)
                 If _mySingleton.TypeOfMasterfile = MasterfileType.DistrictDriven Then
                     ' A 3-character district keeps its last two characters ("012" becomes "12"). A
                     ' shorter one is left-padded ("7" becomes "07").
@@ -290,8 +292,6 @@ Partial Public NotInheritable Class MasterfileDataCache
                         Mid(newModelNumber, 87, 2) = Year
                     End If
                 End If
-                ' The Mid statement never lengthens the string, so only position 89 receives a
-                ' "0".
                 Mid(newModelNumber, 89, 2) = "00"
 
 
@@ -311,10 +311,15 @@ Partial Public NotInheritable Class MasterfileDataCache
                      "QCC",
                      "XDS")
             With EntryPoint.MFSocketProxy
-                .SendCommand(scInfo,
-                          New ServerCommandInfo(scInfo,
-                      "05", "01", "00", "Y", newModelNumber, authAsm, authTbl, 0, 0))
-
+                Try
+                    .SendCommand(scInfo,
+                              New ServerCommandInfo(scInfo,
+                          "05", "01", "00", "Y", newModelNumber, authAsm, authTbl, 0, 0))
+                Catch ex As Exception
+                    ' A failed send ends the request as a timeout does, and the caller sees the error.
+                    HandleScheduleTimeout(Nothing)
+                    Throw
+                End Try
             End With
             ' Blocks until ProcessGetScheduleRecords receives status "03", "04" or an unknown
             ' status, or until HandleScheduleTimeout runs. Each of these clears _IsProcessing.

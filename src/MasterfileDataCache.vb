@@ -257,7 +257,7 @@ Partial Public NotInheritable Class MasterfileDataCache
         dt.Columns.Add(STR_GetAllYear, System.Type.GetType("System.String"))
         dt.Columns.Add(STR_DllRecord, System.Type.GetType("System.String"))
         If fields IsNot Nothing Then
-            Dim idx As Integer = 0
+            Dim idx As Integer = 7 'after the seven combo columns
             For Each fld As FieldInfo In fields
                 If fld.Name = "Tag" Then
                 Else
@@ -265,6 +265,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                     If fld.Name = "IsDirty" Then Continue For
                     fieldType = fld.FieldType
                     dt.Columns.Add(fld.Name, fieldType)
+                    ReDim Preserve values(idx)
                     values(idx) = fld.GetValue(obj)
                     idx += 1
                 End If
@@ -453,10 +454,15 @@ Partial Public NotInheritable Class MasterfileDataCache
         AddHandler EntryPoint.MFSCB.NotifyProcessCommand, AddressOf ProcessMasterfileMasterRecords
         AddHandler EntryPoint.MFSCB.NotifyServerTimeout, AddressOf HandlMasterfileMasterRecordsTimeout
         Dim serverTask As New TELTANORSystem.ConstantsAndStructures.TELTANORDataStructures.ServerTaskInfo("QQCC", "QCC", "XDS")
-        Call EntryPoint.MFSocketProxy.SendCommand(serverTask, _
-                    New TELTANORSystem.ConstantsAndStructures.TELTANORDataStructures.ServerCommandInfo(serverTask, "05", "01", "00", _
-                                                                                                 "Y", "", "SYSCTL", _
-                                                                                                 "M_MASTERFILES", 0, 0))
+        Try
+            Call EntryPoint.MFSocketProxy.SendCommand(serverTask, _
+                        New TELTANORSystem.ConstantsAndStructures.TELTANORDataStructures.ServerCommandInfo(serverTask, "05", "01", "00", _
+                                                                                                     "Y", "", "SYSCTL", _
+                                                                                                     "M_MASTERFILES", 0, 0))
+        Catch ex As Exception
+            'A failed send ends the call as a timeout does
+            HandlMasterfileMasterRecordsTimeout(Nothing)
+        End Try
 
         'Wait for the call to be processed
         While _IsProcessing

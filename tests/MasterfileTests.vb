@@ -135,4 +135,35 @@ Public Class MasterfileTests
                         Assert.False(File.Exists(CacheFile("GLDSYS_DISTRICT_CACHE")))
                     End Sub)
     End Sub
+
+    <Fact>
+    Public Sub AReadThatFailsIsNotKeptAndTheNextReadsAgain()
+        TestApp.ResetData()
+        TestApp.Start()
+        TestApp.Run(Sub()
+                        MasterfileDataCache.ClearAllRecords()
+                        ' Code, district, district and year, year, and both kinds of salary schedule.
+                        Dim reads As Func(Of DataTable)() = {
+                            Function() MasterfileDataCache.QSSCUSTM_DISTRICT_CACHE.GetAll(),
+                            Function() MasterfileDataCache.PERPAY_LOCATION_CACHE.GetAllForDistrict("01"),
+                            Function() MasterfileDataCache.PERPAY_D_CALENDAR_CACHE.GetAllForDistrictYear("02", "2026"),
+                            Function() MasterfileDataCache.GLDSYS_DISTRICT_CACHE.GetAllForYear("2026"),
+                            Function() MasterfileDataCache.PERPAY_D_PC_SCHEDULE_ENHANCED_CACHE.GetAllForDistrictYear("01", "2026"),
+                            Function() MasterfileDataCache.PERPAY_D_PC_SCHEDULE_STANDARD_CACHE.GetAllForDistrictYear("01", "2026")}
+                        ' The server cannot read its tables for a moment.
+                        Using New FileStream(Path.Combine(TestApp.DataFolder, "MF", "stamps.txt"), FileMode.Open, FileAccess.Read, FileShare.None)
+                            MasterfileDataCache.RefreshCache()
+                            Assert.All(reads, Sub(read) Assert.Null(read()))
+                        End Using
+                        Assert.Equal({2, 3, 3, 2, 2, 2}, reads.Select(Function(read) read().Rows.Count))
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ARecordIsNotEqualToNothing()
+        Dim rec As New MasterfileRecordBase(New PERPAY.LOCATION(""))
+        Assert.False(rec = Nothing)
+        Assert.False(Nothing = rec)
+        Assert.False(rec.Equals(Nothing))
+    End Sub
 End Class
