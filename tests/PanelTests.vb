@@ -12,18 +12,6 @@ Imports System.Threading.Tasks
 Public Class PanelTests
     Private Shared ReadOnly Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
-    ''' <summary>Changes the stored requests (the test's copy of the seed).</summary>
-    Private Shared Sub EditRequests(edit As Action(Of JArray))
-        Dim file As String = Path.Combine(TestApp.DataFolder, "api", "requests.json")
-        Dim requests = JArray.Parse(IO.File.ReadAllText(file))
-        edit(requests)
-        IO.File.WriteAllText(file, requests.ToString)
-    End Sub
-
-    Private Shared Function Request(requests As JArray, dist As String, no As Integer) As JObject
-        Return requests.Cast(Of JObject).Single(Function(r) CStr(r("DiNo")) = dist AndAlso CInt(r("WfReqNo")) = no)
-    End Function
-
     ''' <summary>The request numbers in the grid, in order.</summary>
     Private Shared Function Grid(frm As frmMain) As String
         Return TestApp.Run(Function() String.Join(",", frm.ctlReqNewPositionFund.grdMain.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value))))
@@ -94,7 +82,7 @@ Public Class PanelTests
 
     <Fact>
     Public Sub RetrieveListsThePendingRequestsAndEachCriterionNarrowsTheGrid()
-        Dim frm = TestApp.OpenPanel(Sub() EditRequests(Sub(reqs)
+        Dim frm = TestApp.OpenPanel(Sub() TestApp.EditRequests(Sub(reqs)
                                                    Request(reqs, "01", 3)("HrwfAppData").Single(Function(f) CStr(f("FieldName")) = "$POSFY")("FieldData") = "2027"
                                                    Request(reqs, "01", 4)("HrwfAppData").Single(Function(f) CStr(f("FieldName")) = "$POSFY")("FieldData") = "2027"
                                                    Request(reqs, "01", 2)("AuditId") = "HRMGR"

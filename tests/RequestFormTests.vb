@@ -69,21 +69,12 @@ Public Class RequestFormTests
     End Function
 
     Private Shared Function StoredRequest(no As Integer, Optional dist As String = "01") As JObject
-        Return JArray.Parse(File.ReadAllText(Path.Combine(TestApp.DataFolder, "api", "requests.json"))).
-            Cast(Of JObject).First(Function(r) r("DiNo").ToString = dist AndAlso CInt(r("WfReqNo")) = no)
+        Return TestApp.Request(JArray.Parse(File.ReadAllText(Path.Combine(TestApp.DataFolder, "api", "requests.json"))), dist, no)
     End Function
 
     Private Shared Function StoredField(no As Integer, name As String, Optional dist As String = "01") As String
         Return String.Join(",", StoredRequest(no, dist)("HrwfAppData").Where(Function(f) f("FieldName").ToString = name).Select(Function(f) f("FieldData").ToString))
     End Function
-
-    ''' <summary>Changes request 01/1 in the service's store.</summary>
-    Private Shared Sub ChangeRequest1(change As Action(Of JObject))
-        Dim file As String = Path.Combine(TestApp.DataFolder, "api", "requests.json")
-        Dim all = JArray.Parse(IO.File.ReadAllText(file))
-        change(all.Cast(Of JObject).First(Function(r) r("DiNo").ToString = "01" AndAlso CInt(r("WfReqNo")) = 1))
-        IO.File.WriteAllText(file, all.ToString)
-    End Sub
 
     Private Const Request2 As String = "|L|TOM WELLS|Custodian|Night custodian for the new gym|000420|0200|000001|0020|CLASNP|02|CL - CLASS|YR12|1.0000|5.00|20260701"
     Private Const Request2Lines As String = "1 60.00 01-0000-0000-2700-2400; 2 40.00 01-0000-0000-7200-2400"
@@ -168,7 +159,7 @@ Public Class RequestFormTests
     <Fact>
     Public Sub AnErrorWhileLoadingTheRequestIsTold()
         ' Request 1's comment comes back from the service as null.
-        Dim frm = OpenPanel(Sub() ChangeRequest1(Sub(req1) req1("HrwfAppData").Where(Function(f) f("FieldName").ToString = "$POSRQSTCOMT").Single()("FieldData") = JValue.CreateNull()))
+        Dim frm = OpenPanel(Sub() TestApp.EditRequests(Sub(reqs) TestApp.Request(reqs, "01", 1)("HrwfAppData").Where(Function(f) f("FieldName").ToString = "$POSRQSTCOMT").Single()("FieldData") = JValue.CreateNull()))
         OpenRequest(frm, frm.tsbInspect, 0)
         TestApp.WaitFor(Function() TestApp.Messages.Count > 0)
         Assert.StartsWith("Object reference not set to an instance of an object", Assert.Single(TestApp.TakeMessages()))
@@ -298,7 +289,7 @@ Public Class RequestFormTests
         TestApp.Run(Sub() req.txtDescription.Text = "Two math sections")
         EditCell(req, 3, 0, "01-3010-1110-1000-1100")
         ' Request 1 is gone from the service before the save.
-        ChangeRequest1(Sub(req1) req1.Remove())
+        TestApp.EditRequests(Sub(reqs) TestApp.Request(reqs, "01", 1).Remove())
         Assert.False(Click(req, req.tsbSave))
         Assert.Equal({"404 Not Found: PUT /hrrqrequests/01/000000001"}, TestApp.TakeMessages())
         Assert.Equal("Two math sections", TestApp.Run(Function() req.txtDescription.Text))

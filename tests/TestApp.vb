@@ -1,6 +1,7 @@
 Imports System.IO
 Imports System.Reflection
 Imports System.Threading
+Imports Newtonsoft.Json.Linq
 Imports TELTANORSystem.TELTANORNetBase
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
@@ -85,6 +86,19 @@ Friend Module TestApp
         MasterfileDataCache.QSSCUSTM_USERSEC256_CACHE.ClearMasterfiles()
         KeepOpen.Clear()
     End Sub
+
+    ''' <summary>Changes the stored requests (the test's copy of the seed).</summary>
+    Public Sub EditRequests(edit As Action(Of JArray))
+        Dim file As String = Path.Combine(DataFolder, "api", "requests.json")
+        Dim requests = JArray.Parse(IO.File.ReadAllText(file))
+        edit(requests)
+        IO.File.WriteAllText(file, requests.ToString)
+    End Sub
+
+    ''' <summary>The stored request of this district and number.</summary>
+    Public Function Request(requests As JArray, dist As String, no As Integer) As JObject
+        Return requests.Cast(Of JObject).Single(Function(r) CStr(r("DiNo")) = dist AndAlso CInt(r("WfReqNo")) = no)
+    End Function
 
     ''' <summary>The tree node with this text, at any level.</summary>
     Public Function FindNode(nodes As TreeNodeCollection, text As String) As TreeNode
