@@ -56,7 +56,7 @@ Partial Public Class frmReqNewPosition
             ' Index 2 is the AcctLookup button column and index 3 is Account, in the order
             ' FormatMainGrid adds them. User column reordering changes DisplayIndex, not Index, so
             ' these numbers stay valid.
-            If grdMain.ColIndex = grdMain.Columns(2).Index Then
+            If grdMain.ColIndex = grdMain.Columns(CLookup).Index Then
                 Try
                     LaunchAccountLookup()
                 Catch ex As Exception
@@ -67,7 +67,7 @@ Partial Public Class frmReqNewPosition
     Private Sub grdMain_MouseClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles grdMain.MouseClick
         ' if the user clicks the account lookup button 
         ' launch the account lookup
-        If grdMain.ColIndex = grdMain.Columns(2).Index Then
+        If grdMain.ColIndex = grdMain.Columns(CLookup).Index Then
             Try
                 LaunchAccountLookup()
             Catch ex As Exception
@@ -89,7 +89,7 @@ Partial Public Class frmReqNewPosition
     End Sub
     Private Sub grdMain_CellEnter(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles grdMain.CellEnter
         Try
-            If e.ColumnIndex = 3 Then
+            If e.ColumnIndex = CAccount Then
                 ' This remembers the account as it was on entry. CellValidating re-checks the
                 ' account only when the text has changed from this value.
                 _holdAccount = grdMain.GetCellValue(e.ColumnIndex, e.RowIndex).ToString
@@ -104,7 +104,7 @@ Partial Public Class frmReqNewPosition
         ' The uncommitted new row is never validated.
         If grdMain.Rows(e.RowIndex).IsNewRow Then Exit Sub
 
-        If e.ColumnIndex = 3 Then
+        If e.ColumnIndex = CAccount Then
             ' account class validator
             If e.FormattedValue.ToString().Length > 0 Then
                 If _holdAccount <> e.FormattedValue.ToString Then
@@ -126,7 +126,7 @@ Partial Public Class frmReqNewPosition
                                 Else
                                     AcctClass.ToggleAccountMode()
                                     AcctClass.ClipText = resolvedAccount
-                                    grdMain.SetCellValue(3, e.RowIndex, AcctClass.Text)
+                                    grdMain.SetCellValue(CAccount, e.RowIndex, AcctClass.Text)
 
                                     AddAccountToGlobalAccountList(resolvedAccount, DistrictRecord(MainForm.CurrentDistrict, MainForm.CurrentYear))
                                 End If
@@ -159,7 +159,7 @@ Partial Public Class frmReqNewPosition
                 End If
             End If
         End If
-        If e.ColumnIndex = 1 Then
+        If e.ColumnIndex = CPercent Then
             If e.FormattedValue.ToString.Length > 0 Then
                 Try
                     Dim dPercent As String = e.FormattedValue.ToString()
@@ -180,8 +180,8 @@ Partial Public Class frmReqNewPosition
         Try
             _IsDirty = True
             Select Case grdMain.GetCurrentColumn()
-                Case 3
-                Case 1
+                Case CAccount
+                Case CPercent
             End Select
         Catch ex As Exception
         End Try
@@ -319,7 +319,7 @@ Partial Public Class frmReqNewPosition
             Try
                 ' An empty or unreadable cell falls back to blank text. The lookup then opens with
                 ' no starting account.
-                Account.Text = grdMain.GetCellValue(3, grdMain.GetCurrentRow()).ToString
+                Account.Text = grdMain.GetCellValue(CAccount, grdMain.GetCurrentRow()).ToString
             Catch
                 Account.Text = ""
             End Try
@@ -361,7 +361,7 @@ Partial Public Class frmReqNewPosition
     End Sub
     Private Sub UpdateClipText(ByVal clipText As String)
         internalAcctControl.ClipText = GLLookupWrapper.AccountReturned
-        grdMain.SetCellValue(3, grdMain.GetCurrentRow(), internalAcctControl.FormattedText)
+        grdMain.SetCellValue(CAccount, grdMain.GetCurrentRow(), internalAcctControl.FormattedText)
     End Sub
 
 #End Region
@@ -403,8 +403,8 @@ Partial Public Class frmReqNewPosition
 
             ' setup the percent column
             .Columns.Add(_PercentCol)
-            .Columns(1).Name = "Percent"
-            .Columns(1).HeaderText = "Percent"
+            .Columns(CPercent).Name = "Percent"
+            .Columns(CPercent).HeaderText = "Percent"
             .Columns("Percent").Width = 135
             .Columns("Percent").ReadOnly = False
             .Columns("Percent").Visible = True
@@ -415,8 +415,8 @@ Partial Public Class frmReqNewPosition
 
             ' setup the account button column
             .Columns.Add(_LookupCol)
-            .Columns(2).Name = "AcctLookup"
-            .Columns(2).HeaderText = ""
+            .Columns(CLookup).Name = "AcctLookup"
+            .Columns(CLookup).HeaderText = ""
             .Columns("AcctLookup").Width = 25
             .Columns("AcctLookup").ReadOnly = False
             .Columns("AcctLookup").Visible = True
@@ -426,10 +426,10 @@ Partial Public Class frmReqNewPosition
             ' setup the account
             SetupGridAcct(grdMain, MasterfileDataCache.GLDSYS_DISTRICT_CACHE.GetARecordAsDLL(TELTANORClass.UserYear, _CurrentDist))
             .Columns.Add(_AcctCol)
-            .Columns(3).Name = "Account"
+            .Columns(CAccount).Name = "Account"
             ' The Account header text comes from the district record's AcctTitle, so it can differ
             ' by district and year.
-            .Columns(3).HeaderText = MasterfileDataCache.GLDSYS_DISTRICT_CACHE.GetARecordAsDLL(TELTANORClass.UserYear, _CurrentDist).AcctTitle
+            .Columns(CAccount).HeaderText = MasterfileDataCache.GLDSYS_DISTRICT_CACHE.GetARecordAsDLL(TELTANORClass.UserYear, _CurrentDist).AcctTitle
             .Columns("Account").Width = 400
             .Columns("Account").ReadOnly = False
             .Columns("Account").Visible = True
