@@ -379,13 +379,13 @@ Partial Public Class frmReqNewPosition
         ' One failed restore skips the remaining ones, because all share a single Try.
         Try
             If Not InitialLoad Then
-                cboLocation.SelectedValue = CObj(strCboLocationValue)
-                cboBU.SelectedValue = CObj(strCboBUValue)
-                cboEmpType.SelectedValue = CObj(strCboEmpTypeValue)
-                cboWorkCal.SelectedValue = CObj(strCboWorkCalValue)
-                cboJobCode.SelectedValue = CObj(strCboJobCodeValue)
-                cboJobCategory.SelectedValue = CObj(strCboJobCategoryValue)
-                cboSupPosition.SelectedValue = CObj(strCboSupPositionValue)
+                cboLocation.SelectedValue = strCboLocationValue
+                cboBU.SelectedValue = strCboBUValue
+                cboEmpType.SelectedValue = strCboEmpTypeValue
+                cboWorkCal.SelectedValue = strCboWorkCalValue
+                cboJobCode.SelectedValue = strCboJobCodeValue
+                cboJobCategory.SelectedValue = strCboJobCategoryValue
+                cboSupPosition.SelectedValue = strCboSupPositionValue
             End If
         Catch ex As Exception
         End Try

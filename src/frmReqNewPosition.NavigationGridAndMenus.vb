@@ -113,7 +113,7 @@ Partial Public Class frmReqNewPosition
 
                     ' validate the account class
                     If AcctClass.PseudoMode Then
-                        Dim pseudoText As String = AcctClass.Text.ToString.Trim
+                        Dim pseudoText As String = AcctClass.Text.Trim
                         If pseudoText <> Nothing Then
                             If pseudoText.Trim <> "" Then
                                 Dim resolvedAccount As String = GlobalServerCalls.GetResolvedAcctClassFromPseudoCode(MainForm.CurrentDistrict, MainForm.CurrentYear, pseudoText)
@@ -135,7 +135,7 @@ Partial Public Class frmReqNewPosition
                     Else
                         Dim formattedText As String = e.FormattedValue.ToString
                         If formattedText <> Nothing Then
-                            If formattedText.ToString <> "" Then
+                            If formattedText <> "" Then
                                 ' The formatted text goes through internalAcctControl to get the
                                 ' ClipText form that the validator takes.
                                 internalAcctControl.Text = formattedText

@@ -779,9 +779,9 @@ Public Class uctlPlacement
 
 
         If Mode = PlacementMode.Enhanced Then
-            MasterfileDataCache.PERPAY_D_PC_RANGE_DEF_CACHE.PopulateComboBox(_District, _FiscalYear, SS.ToString.PadLeft(2, "0"), "00", True, , , cboPlacementRange)
+            MasterfileDataCache.PERPAY_D_PC_RANGE_DEF_CACHE.PopulateComboBox(_District, _FiscalYear, SS.PadLeft(2, "0"), "00", True, , , cboPlacementRange)
         Else
-            MasterfileDataCache.PERPAY_D_SCHED_MATRIX_CACHE.PopulateComboBox(_District, _FiscalYear, SS.ToString.PadLeft(2, "0"), "00", True, , , cboPlacementRange)
+            MasterfileDataCache.PERPAY_D_SCHED_MATRIX_CACHE.PopulateComboBox(_District, _FiscalYear, SS.PadLeft(2, "0"), "00", True, , , cboPlacementRange)
         End If
 
         Return ""
