@@ -104,8 +104,8 @@ Partial Public Class frmReqNewPosition
                 ' or falls outside 1 to 24, throws and that field is skipped.
                 If custField.FieldName.Contains("$POSACCTCLSS") Then 'Account Distribute
                     Try
-                        Dim i As String = custField.FieldName.Replace("$POSACCTCLSS:", "").Trim
-                        Dim idx As Integer = CType(i, Integer) - 1
+                        Dim lineSuffix As String = custField.FieldName.Replace("$POSACCTCLSS:", "").Trim
+                        Dim idx As Integer = CType(lineSuffix, Integer) - 1
                         gl(idx) = custField.FieldData.TrimEnd()
 
                     Catch ex As Exception
@@ -115,8 +115,8 @@ Partial Public Class frmReqNewPosition
                 If custField.FieldName.Contains("$POSACCTPCT") Then
                     'Account Distribution ptn
                     Try
-                        Dim i As String = custField.FieldName.Replace("$POSACCTPCT:", "").Trim
-                        Dim idx As Integer = CType(i, Integer) - 1
+                        Dim lineSuffix As String = custField.FieldName.Replace("$POSACCTPCT:", "").Trim
+                        Dim idx As Integer = CType(lineSuffix, Integer) - 1
                         gp(idx) = custField.FieldData.TrimEnd()
 
                     Catch ex As Exception

@@ -162,10 +162,10 @@ Partial Public Class frmReqNewPosition
         If e.ColumnIndex = CPercent Then
             If e.FormattedValue.ToString.Length > 0 Then
                 Try
-                    Dim dPercent As String = e.FormattedValue.ToString()
+                    Dim percentText As String = e.FormattedValue.ToString()
                     ' Exactly 100 is accepted. Text that CDbl cannot convert throws, the exception
                     ' is swallowed, and the value is let through.
-                    If CDbl(dPercent) > 100 Then
+                    If CDbl(percentText) > 100 Then
                         grdMain.Rows(e.RowIndex).ErrorText = "The percent cannot be greater than 100%."
                         MessageBox.Show("The amount cannot be greater than 100%.", _holdScreenName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         e.Cancel = True

@@ -158,7 +158,7 @@ Public Class frmShowHRWF
     End Sub
 
     Private Sub tsbAttachments_Click(sender As System.Object, e As System.EventArgs) Handles tsbAttachments.Click
-        Dim thp As MarshallerObjects.AttachmentDocType
+        Dim docType As MarshallerObjects.AttachmentDocType
         Dim selRequestNumber As String
         Dim selSeries As String
         Dim selSourceId As String
@@ -174,16 +174,16 @@ Public Class frmShowHRWF
 
             Select Case selSeries
                 Case "001001"
-                    thp = MarshallerObjects.AttachmentDocType.PositionRequest
+                    docType = MarshallerObjects.AttachmentDocType.PositionRequest
                 Case "001002"
-                    thp = MarshallerObjects.AttachmentDocType.PositionReview
+                    docType = MarshallerObjects.AttachmentDocType.PositionReview
                 Case "001003"
-                    thp = MarshallerObjects.AttachmentDocType.Transaction
+                    docType = MarshallerObjects.AttachmentDocType.Transaction
             End Select
 
-            AttachmentsManager.LaunchAttachmentTool(thp, selSourceId, selAttYear, selRequestNumber)
+            AttachmentsManager.LaunchAttachmentTool(docType, selSourceId, selAttYear, selRequestNumber)
             Dim attLookupData As MarshallerObjects.AttachmentLookupdata = Nothing
-            attLookupData = AttachmentsManager.GetAttachmentsList(thp, selSourceId, selAttYear, selRequestNumber)
+            attLookupData = AttachmentsManager.GetAttachmentsList(docType, selSourceId, selAttYear, selRequestNumber)
 
         Catch ex As Exception
             MsgBox(ex.Message)

@@ -1081,16 +1081,16 @@ Public Class uctlPlacement
         Else
             Dim SchedData As TELTANORSystem.Databases.PERPAY.D_SCHED_MATRIX = MasterfileDataCache.PERPAY_D_SCHED_MATRIX_CACHE.GetARecordAsDLL _
                                   (_District, _FiscalYear, SS, currRange, "00")
-            Dim Strelement As Double = 0.0
+            Dim stepAmount As Double = 0.0
 
             ' Step "03" reads Amount(2). No step ("00") or no matrix record leaves no amount to
             ' check, so the step passes, as a step with no cell row does in Enhanced mode.
             Try
-                Strelement = SchedData.Amount(CInt(currStep) - 1)
+                stepAmount = SchedData.Amount(CInt(currStep) - 1)
             Catch ex As Exception
                 Return True
             End Try
-            If Strelement = 0.0 Then
+            If stepAmount = 0.0 Then
                 Return False
             End If
 
