@@ -22,8 +22,7 @@ Partial Public Class frmReqNewPosition
             ' Field names are trimmed on both sides before matching, but data only loses trailing
             ' spaces, so leading spaces in a value are kept.
             For Each custField In rec.HrwfAppData
-                Dim temp As String = custField.FieldName.Trim
-                Select Case temp
+                Select Case custField.FieldName.Trim
                     Case "$POSTYPE"
                         cboType.SelectedValue = custField.FieldData.TrimEnd()
                     Case "$POSRQSTBY"

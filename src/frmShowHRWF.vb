@@ -357,7 +357,6 @@ Public Class frmShowHRWF
     End Sub
 
     Private Sub BuildFormCaption()
-        Dim strCaption As String
 
         Try
             ' Set form caption

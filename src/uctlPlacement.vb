@@ -506,8 +506,7 @@ Public Class uctlPlacement
         ' The amount and kind are shown only when a schedule, range and step are filled in and the
         ' step lies between the schedule's first and last step. Otherwise the label is cleared.
         If SalarySchedule <> String.Empty And Range <> String.Empty And [Step] <> String.Empty Then
-            Dim stepIsValid As Boolean = IsValidStep([Step])
-            If stepIsValid = True Then
+            If IsValidStep([Step]) Then
                 Dim currentschedule As TELTANORSystem.Databases.PERPAY.D_PC_SCHEDULE
                 If Mode = PlacementMode.Enhanced Then
                     currentschedule = MasterfileDataCache.PERPAY_D_PC_SCHEDULE_ENHANCED_CACHE.GetARecordAsDLL _
@@ -586,8 +585,6 @@ Public Class uctlPlacement
     Private Function IsValidStep(ByVal stepValue As String) As Boolean
 
 
-        Dim retValue As Boolean = False
-
         Dim currentschedule As TELTANORSystem.Databases.PERPAY.D_PC_SCHEDULE
 
         If Mode = PlacementMode.Enhanced Then
@@ -600,9 +597,7 @@ Public Class uctlPlacement
 
         ' Val compares numerically, so "07" and "7" are the same step. With BegStep 01 and MaxStep
         ' 10, steps 01 through 10 pass. Val of empty or non-numeric text is 0.
-        retValue = (Val(currentschedule.MaxStep) >= Val(stepValue) And Val(currentschedule.BegStep) <= Val(stepValue))
-
-        Return retValue
+        Return (Val(currentschedule.MaxStep) >= Val(stepValue) And Val(currentschedule.BegStep) <= Val(stepValue))
 
 
     End Function
