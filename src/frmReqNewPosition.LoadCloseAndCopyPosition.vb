@@ -80,10 +80,9 @@ Partial Public Class frmReqNewPosition
     End Sub
 
     ''' <summary>
-    ''' Despite its name, this handles MouseMove, so any pointer movement over the form clears the
-    ''' status text.
+    ''' Any pointer movement over the form clears the status text.
     ''' </summary>
-    Private Sub frmReqNewPosition_MouseClick(sender As Object, e As MouseEventArgs) Handles Me.MouseMove
+    Private Sub frmReqNewPosition_MouseMove(sender As Object, e As MouseEventArgs) Handles Me.MouseMove
         SetFormDisplayStatus(Me, "")
     End Sub
 

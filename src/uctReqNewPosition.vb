@@ -130,7 +130,7 @@ Public Class uctReqNewPosition
     ''' <summary>
     ''' Runs on a double-click. The column header row has index -1 and is ignored.
     ''' </summary>
-    Private Sub grdMain_CellContentClick(ByVal Sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdMain.CellDoubleClick
+    Private Sub grdMain_CellDoubleClick(ByVal Sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdMain.CellDoubleClick
         'ignore row header
         If e.RowIndex = -1 Then Exit Sub
 
