@@ -396,13 +396,13 @@ Partial Public Class frmReqNewPosition
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub GetRoutingGroups()
-        Dim os As String = ""
+        Dim errorMessage As String = ""
         Dim dtos As List(Of TELTANORNetRestClients.DTO.HRSPay.HrwfGroupDto) = Nothing
         Dim apiCall As New TELTANORNetRestClients.WebApiSyncCalls(Of TELTANORNetRestClients.DTO.HRSPay.HrwfGroupDto)
 
         ' The group list is fetched for _CurrentDist. Success is judged only by dtos being set.
         ' When dtos stays Nothing, cboGroups is left unchanged and _GroupsLoaded stays False.
-        Dim blnSuccess As Boolean = apiCall.GetListOfRecords(String.Format("/hrwfgroups/{0}", _CurrentDist), dtos, os)
+        Dim blnSuccess As Boolean = apiCall.GetListOfRecords(String.Format("/hrwfgroups/{0}", _CurrentDist), dtos, errorMessage)
 
         If Not IsNothing(dtos) Then
 

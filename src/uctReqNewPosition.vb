@@ -552,14 +552,14 @@ Public Class uctReqNewPosition
                 .Rfu = existingRecord.Rfu
             End With
             Dim returnMessage3 As String = ""
-            Dim success As DTO.HRSPay.HrrqRequestDto = Nothing
+            Dim returnedRecord As DTO.HRSPay.HrrqRequestDto = Nothing
             Dim rc2 As New WebApiSyncCalls(Of DTO.HRSPay.HrrqRequestDto)
-            Dim success2 As Boolean = rc2.UpDateSingleRecord(
+            Dim success As Boolean = rc2.UpDateSingleRecord(
                 $"/hrrqrequests/updateheader/{_SearchedDistrict}",
-                success,
+                returnedRecord,
                 returnMessage3,
                 input)
-            If success2 Then
+            If success Then
                 MsgBox("Status Updated.")
             Else
                 MsgBox("Update Failed: " & returnMessage3)
