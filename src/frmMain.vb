@@ -124,9 +124,8 @@ Public Class frmMain
             Case "1"
                 'retrieve Data
                 treeAP.SelectedNode = treeAP.Nodes(0).Nodes(0)
-                Dim SelectedNode = treeAP.SelectedNode
                 SetFormDisplayStatus(Me, Nothing)
-                Dim LN As LinkNode = TryCast(SelectedNode, LinkNode)
+                Dim LN As LinkNode = TryCast(treeAP.SelectedNode, LinkNode)
                 If LN Is Nothing Then Exit Sub
                 holdSelectedNode = LN
                 HandleLinkNodeDblClick(LN)
@@ -319,9 +318,8 @@ Public Class frmMain
         End If
         enterKey = False
         Dim tv As TreeView = CType(sender, TreeView)
-        Dim SelectedNode = tv.SelectedNode
         SetFormDisplayStatus(Me, Nothing)
-        Dim LN As LinkNode = TryCast(SelectedNode, LinkNode)
+        Dim LN As LinkNode = TryCast(tv.SelectedNode, LinkNode)
         If LN IsNot Nothing Then
             holdSelectedNode = LN
             HandleLinkNodeDblClick(LN)
@@ -339,9 +337,8 @@ Public Class frmMain
 
     Private Sub treeAP_NodeMouseDoubleClick(sender As Object, e As TreeNodeMouseClickEventArgs) Handles treeAP.NodeMouseDoubleClick
         Dim tv As TreeView = CType(sender, TreeView)
-        Dim SelectedNode = tv.SelectedNode
         SetFormDisplayStatus(Me, Nothing)
-        Dim LN As LinkNode = TryCast(SelectedNode, LinkNode)
+        Dim LN As LinkNode = TryCast(tv.SelectedNode, LinkNode)
         If LN IsNot Nothing Then
             holdSelectedNode = LN
             HandleLinkNodeDblClick(LN)
@@ -363,7 +360,6 @@ Public Class frmMain
     Private Sub HandleLinkNodeDblClick(ByVal LN As LinkNode)
         EnableDisableFields(LN)
         If LN Is Nothing Then Exit Sub
-        Dim ModuleTaskNameFlag As String = String.Concat(Trim(LN.ModuleTaskName), "<>", LN.ModuleTaskFlag)
         ' Nodes with a blank task flag only update the toolbar.
         If LN.ModuleTaskFlag.Trim = "" Then Exit Sub
         Dim districtStr = DistrictRecord.DisplayDistrict(CurrentDistrict, CurrentYear)
@@ -432,7 +428,6 @@ Public Class frmMain
                     Case "Label1"
                     Case "uctReqNewPosition"
                         Try
-                            Dim fsme As uctReqNewPosition = CType(temp, uctReqNewPosition)
                             ' The loaded request panel is kept only when the caller asked for it
                             ' by this key and it is the same instance held in
                             ' ctlReqNewPositionFund.
@@ -553,7 +548,6 @@ Public Class frmMain
 
     Private Sub SetupTree(ByVal linkNodes() As LinkNode, ByVal showIcons As Boolean)
         Dim GroupNode As System.Windows.Forms.TreeNode = Nothing
-        Dim FileNode As System.Windows.Forms.TreeNode = Nothing
         treeAP.Nodes.Clear()
         If linkNodes Is Nothing Then Exit Sub
         Dim L1Collection As New ArrayList  'ArrayList(LinkNode)
