@@ -157,10 +157,10 @@ Public Class frmMain
             If Not res Then Throw New Exception(errorMessage)
 
             Dim idx As Integer = -1
-            For Each nnn As String In linkData
+            For Each record As String In linkData
                 idx += 1
                 ReDim Preserve linkNodes(idx)
-                linkNodes(idx) = LinkNode.FromString(nnn)
+                linkNodes(idx) = LinkNode.FromString(record)
             Next
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.OkOnly, ApplicationFriendlyName)
@@ -421,10 +421,10 @@ Public Class frmMain
         ' removes at most one control and then restarts the For Each, because the collection has
         ' changed. A pass that removes nothing ends the loop.
         Do While SplitContainer2.Panel1.Controls.Count > 1
-            Dim temp As Control
-            For Each temp In SplitContainer2.Panel1.Controls
+            Dim ctl As Control
+            For Each ctl In SplitContainer2.Panel1.Controls
                 IsFoundAndRemoved = False
-                Select Case temp.Name
+                Select Case ctl.Name
                     Case "Label1"
                     Case "uctReqNewPosition"
                         Try
@@ -432,7 +432,7 @@ Public Class frmMain
                             ' by this key and it is the same instance held in
                             ' ctlReqNewPositionFund.
                             If ControlNameToKeep = "ReqNewPosition" Then
-                                If temp.Equals(ctlReqNewPositionFund) Then
+                                If ctl.Equals(ctlReqNewPositionFund) Then
                                     keepAlreadyLoadedControl = True
                                     Exit Try
                                 End If
@@ -451,12 +451,12 @@ Public Class frmMain
                         Catch ex As Exception
                         End Try
                     Case Else
-                        If temp.Name = ControlNameToKeep Then
+                        If ctl.Name = ControlNameToKeep Then
                             keepAlreadyLoadedControl = True
                             Continue For
                         End If
 
-                        If temp.Equals(ctlReqNewPositionFund) Then
+                        If ctl.Equals(ctlReqNewPositionFund) Then
                             If Not ctlReqNewPositionFund Is Nothing Then
                                 With SplitContainer2
                                     .Panel2Collapsed = False
@@ -467,7 +467,7 @@ Public Class frmMain
                             IsFoundAndRemoved = True
                             Exit For
                         Else
-                            SplitContainer2.Panel1.Controls.Remove(temp)
+                            SplitContainer2.Panel1.Controls.Remove(ctl)
                             IsFoundAndRemoved = True
                             Exit For
                         End If
@@ -668,48 +668,48 @@ Again:
     Private Function getGroupLinkNodeFromID(ByVal TV As TreeView, ByVal id As String) As LinkNode
         Dim tn As TreeNode
         Dim ln As LinkNode = Nothing
-        Dim accNode As LinkNode = Nothing
-        Dim iid As String = Nothing
-        Dim Ndx As ArrayList
+        Dim groupNode As LinkNode = Nothing
+        Dim groupId As String = Nothing
+        Dim allNodes As ArrayList
 
-        Ndx = GetAllNodes(TV)
+        allNodes = GetAllNodes(TV)
         ' A group's ID is its deepest non-blank category. The first group in depth-first tree
         ' order wins when two share an ID. Nothing is returned when none matches.
-        For Each tn In Ndx
+        For Each tn In allNodes
             If tn.GetType Is GetType(LinkNode) Then
                 ln = CType(tn, LinkNode)
                 If ln.RecordType <> "G" Then Continue For
                 If Trim(ln.Category3).Length = 0 Then
                     If Trim(ln.Category2).Length = 0 Then
-                        iid = ln.Category1
+                        groupId = ln.Category1
                     Else
-                        iid = ln.Category2
+                        groupId = ln.Category2
                     End If
                 Else
-                    iid = ln.Category3
+                    groupId = ln.Category3
                 End If
-                If iid = id Then
-                    accNode = ln
+                If groupId = id Then
+                    groupNode = ln
                     Exit For
                 End If
             End If
         Next
-        Return accNode
+        Return groupNode
     End Function
 
     Private Function GetAllNodes(ByVal TV As TreeView) As ArrayList
-        Dim a As New ArrayList
+        Dim allNodes As New ArrayList
         Dim Nde As TreeNode
         Dim ndeCollection As ICollection
 
         For Each Nde In TV.Nodes
-            a.Add(Nde)
+            allNodes.Add(Nde)
             ' Passing True starts a fresh collection for each root. Each root then contributes
             ' only its own descendants, in depth-first order, right after the root itself.
             ndeCollection = getAllSubNodes(Nde, True)
-            a.AddRange(ndeCollection)
+            allNodes.AddRange(ndeCollection)
         Next
-        Return a
+        Return allNodes
     End Function
 
     Private Function getAllSubNodes(ByVal n As TreeNode, Optional ByVal reset As Boolean = False) As ICollection
@@ -717,17 +717,17 @@ Again:
         ' the same list. Only a top-level call with reset True starts a new one. A reset replaces
         ' the collection rather than clearing it, so a list already returned to a caller keeps its
         ' contents.
-        Static ic As Microsoft.VisualBasic.Collection = New Microsoft.VisualBasic.Collection
+        Static subNodes As Microsoft.VisualBasic.Collection = New Microsoft.VisualBasic.Collection
         Dim cn As TreeNode
 
         If reset = True Then
-            ic = New Microsoft.VisualBasic.Collection
+            subNodes = New Microsoft.VisualBasic.Collection
         End If
         For Each cn In n.Nodes
-            ic.Add(cn)
+            subNodes.Add(cn)
             getAllSubNodes(cn)
         Next
-        Return ic
+        Return subNodes
     End Function
 
     Private Sub setUpStatusStrips()
