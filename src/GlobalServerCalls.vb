@@ -14,7 +14,7 @@ Public NotInheritable Class GlobalServerCalls
     Public Shared Function GetResolvedAcctClassFromPseudoCode(dist As String, Fullfy As String, pseudoCode As String) As String
         ' Request key: district fixed to 2 characters with "0", the last two year digits, then the
         ' pseudo code fixed to 12 with spaces (16 in all). A full year of "2024" gives "24".
-        Dim test As String = CoreRoutines.GetFixedLengthString(dist, 2, "0"c, False) & modGlobal.getFullYear(Fullfy).Substring(2, 2) & CoreRoutines.GetFixedLengthString(pseudoCode, 12, " "c, True)
+        Dim requestKey As String = CoreRoutines.GetFixedLengthString(dist, 2, "0"c, False) & modGlobal.getFullYear(Fullfy).Substring(2, 2) & CoreRoutines.GetFixedLengthString(pseudoCode, 12, " "c, True)
 
         ' The GL callback is shared, so wait out any request in flight, pumping messages to keep
         ' the UI alive.
@@ -36,7 +36,7 @@ Public NotInheritable Class GlobalServerCalls
 
         Dim TaskInfo As New ServerTaskInfo("GLD", "GLD", "GENERAL")
         With EntryPoint.GLSocketProxy
-            .SendCommand(TaskInfo, New ServerCommandInfo(TaskInfo, "18", "03", "00", "N", test))
+            .SendCommand(TaskInfo, New ServerCommandInfo(TaskInfo, "18", "03", "00", "N", requestKey))
         End With 'EntryPoint.GLSocketProxy
         ' Released only by the reply handler or HandleTimeout clearing IsProcessing.
         While EntryPoint.IsProcessing

@@ -210,8 +210,8 @@ Public Class LinkNode
         If buffer.Length <> BUFFER_LENGTH Then
             Throw New InvalidCastException(String.Format("The buffer length should be exactly {0}", BUFFER_LENGTH))
         End If
-        Dim mlk As New LinkNode
-        With mlk
+        Dim node As New LinkNode
+        With node
             .holdRecordType = buffer.Substring(0, 1)
             .holdMasterFileID = buffer.Substring(1, 4)
             ' Description goes through its setter so Text and Name are set. Version does too. The
@@ -228,7 +228,7 @@ Public Class LinkNode
             .holdTransferCode = buffer.Substring(89, 4)
             .holdAdditionalRFU = buffer.Substring(93, 7)
         End With
-        Return mlk
+        Return node
     End Function
 
     Public Overrides Function Clone() As Object
