@@ -5,7 +5,7 @@ Imports TELTANORSystem.GUI.Controls
 Imports SortMode = PELVOTOR.MasterfileDataCache.MasterfileSortMode
 Imports Display = PELVOTOR.MasterfileDataCache.DisplayMode
 
-''' <summary>The masterfile cache (J28, J29) against the masterfile server stand-in's seed data.</summary>
+''' <summary>The masterfile cache against the masterfile server stand-in's seed data.</summary>
 Public Class MasterfileTests
     ''' <summary>What the combo box lists, in order.</summary>
     Private Shared Function Shown(ctl As ComboBox) As String()

@@ -4,10 +4,10 @@ Imports Newtonsoft.Json.Linq
 Imports System.Threading.Tasks
 
 ''' <summary>
-''' The request search panel (J9-J15) as the main window joins it, and the CallType=1 start (J4).
+''' The request search panel as the main window joins it, and the CallType=1 start.
 ''' Seed, district 01: 1 and 2 pending, 3 and 4 submitted; 1 and 3 certificated, requested by
-''' MARIA LOPEZ; 2 and 4 at location 0020; district 02: 1 pending, 2 submitted. (Show, J16, is
-''' in WorkflowTests.)
+''' MARIA LOPEZ; 2 and 4 at location 0020; district 02: 1 pending, 2 submitted. (Show is in
+''' WorkflowTests.)
 ''' </summary>
 Public Class PanelTests
     Private Shared ReadOnly Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance

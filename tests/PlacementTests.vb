@@ -1,9 +1,9 @@
 Imports System.Text.RegularExpressions
 
 ''' <summary>
-''' Salary placement (J25) as the request form hosts it (Placement1, the form opened by Add or
+''' Salary placement as the request form hosts it (Placement1, the form opened by Add or
 ''' Inspect in the main window), in both position-control modes: the mode is switched by the
-''' POSCTL security record of the data copy. (The position picker, J26, is in RequestFormTests.)
+''' POSCTL security record of the data copy. (The position picker is in RequestFormTests.)
 ''' </summary>
 Public Class PlacementTests
 

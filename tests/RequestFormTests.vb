@@ -4,7 +4,7 @@ Imports System.Threading
 Imports Newtonsoft.Json.Linq
 
 ''' <summary>
-''' The request form (J17-J24), opened as the program opens it: HR01 from the tree, Retrieve with
+''' The request form, opened as the program opens it: HR01 from the tree, Retrieve with
 ''' status All (district 01: requests 1 and 2 pending, 3 and 4 submitted), then Inspect, Add or
 ''' Copy in the main window.
 ''' </summary>
@@ -79,7 +79,7 @@ Public Class RequestFormTests
     Private Const Request2 As String = "|L|TOM WELLS|Custodian|Night custodian for the new gym|000420|0200|000001|0020|CLASNP|02|CL - CLASS|YR12|1.0000|5.00|20260701"
     Private Const Request2Lines As String = "1 60.00 01-0000-0000-2700-2400; 2 40.00 01-0000-0000-7200-2400"
 
-    ' ---- J17 open --------------------------------------------------------------------------
+    ' ---- open ------------------------------------------------------------------------------
 
     <Fact>
     Public Sub InspectShowsTheStoredRequestAndItsAccountLines()
@@ -178,7 +178,7 @@ Public Class RequestFormTests
         Assert.Equal({"A function record is not setup for type 001001, this program cannot be used."}, TestApp.TakeMessages())
     End Sub
 
-    ' ---- J18 save --------------------------------------------------------------------------
+    ' ---- save ------------------------------------------------------------------------------
 
     <Fact>
     Public Sub SaveChecksTypeGroupBlankAccountInvalidAccountAndTotalInOrder()
@@ -298,7 +298,7 @@ Public Class RequestFormTests
         Assert.Equal({"You have unsaved changes on this item. Do you want to save them before closing?"}, TestApp.TakeMessages())
     End Sub
 
-    ' ---- J19 copy position -----------------------------------------------------------------
+    ' ---- copy position ---------------------------------------------------------------------
 
     <Theory>
     <InlineData(True)>
@@ -306,7 +306,7 @@ Public Class RequestFormTests
     Public Sub CopyPositionFillsTheChosenPositionsFields(enhanced As Boolean)
         Dim frm = OpenPanel(Sub() TestApp.SetPositionControl(enhanced))
         Dim req = OpenRequest(frm, frm.tsbAdd)
-        ' The picker (J26): the district's positions; Cancel leaves the form as it was.
+        ' The picker: the district's positions; Cancel leaves the form as it was.
         Dim pick = TestApp.OpenModal(Of frmGetPosition)(Sub() req.tsbCopy.PerformClick(), Function(f) f.cboPosition.Items.Count > 0)
         TestApp.Run(Sub()
                         Assert.Equal({"", "000001", "000002", "000003", "000004"}, pick.cboPosition.Items.Cast(Of Object).Select(Function(i) pick.cboPosition.GetItemText(i).Split(" "c)(0)).ToArray)
@@ -331,7 +331,7 @@ Public Class RequestFormTests
         TestApp.CloseModals()
     End Sub
 
-    ' ---- J20 navigation --------------------------------------------------------------------
+    ' ---- navigation ------------------------------------------------------------------------
 
     <Fact>
     Public Sub FirstPreviousNextLastWalkThePanelsGrid()
@@ -352,7 +352,7 @@ Public Class RequestFormTests
         TestApp.CloseModals()
     End Sub
 
-    ' ---- J21 sort --------------------------------------------------------------------------
+    ' ---- sort ------------------------------------------------------------------------------
 
     <Fact>
     Public Sub SortByDescriptionKeepsTheChoicesAndIsTheDefaultNextTime()
@@ -371,7 +371,7 @@ Public Class RequestFormTests
         TestApp.CloseModals()
     End Sub
 
-    ' ---- J22 account lines -----------------------------------------------------------------
+    ' ---- account lines ---------------------------------------------------------------------
 
     <Fact>
     Public Sub DeletingALineRenumbersTheRestAndAddingStopsAt24()
@@ -425,7 +425,7 @@ Public Class RequestFormTests
         TestApp.CloseModals()
     End Sub
 
-    ' ---- J23 attachments, J24 close prompt -------------------------------------------------
+    ' ---- attachments, close prompt ---------------------------------------------------------
 
     <Fact>
     Public Sub AttachmentsNeedAnAddedRequest()

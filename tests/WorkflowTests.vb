@@ -1,7 +1,7 @@
 Imports System.IO
 Imports Newtonsoft.Json.Linq
 
-''' <summary>The workflow view (J27) as the search panel's Show opens it.</summary>
+''' <summary>The workflow view as the search panel's Show opens it.</summary>
 Public Class WorkflowTests
     ''' <summary>Fresh data (changed by prepare), the program started, "New Position Requests"
     ''' (HR01) opened from the tree and the district's requests retrieved with status All.</summary>
