@@ -25,34 +25,34 @@ Namespace TELTANORNetRestClients.StandIn
 
         ''' <summary>Answers one call. False (answer Nothing, errorMessage set) when there is no such route or record.</summary>
         Friend Function Handle(verb As String, path As String, body As String, ByRef answer As String, ByRef errorMessage As String) As Boolean
-            Dim s() As String = path.Trim().Trim("/"c).ToLowerInvariant().Split("/"c)
+            Dim segments() As String = path.Trim().Trim("/"c).ToLowerInvariant().Split("/"c)
             Dim result As Object = Nothing
             Select Case True
-                Case verb = "GET" AndAlso Route(s, "hrrqmetadata")
+                Case verb = "GET" AndAlso Route(segments, "hrrqmetadata")
                     result = Load(Of MenuRecord)("menu.json").Select(Function(m) m.ToRecord()).ToList()
-                Case verb = "GET" AndAlso Route(s, "hrwfgroups", "*")
-                    result = Load(Of RouteGroup)(GroupsFile).Where(Function(g) SameDistrict(g.DiNo, s(1))).
+                Case verb = "GET" AndAlso Route(segments, "hrwfgroups", "*")
+                    result = Load(Of RouteGroup)(GroupsFile).Where(Function(g) SameDistrict(g.DiNo, segments(1))).
                         Select(Function(g) New HrwfGroupDto With {.GroupId = g.GroupId, .Name = g.Name}).ToList()
-                Case verb = "GET" AndAlso Route(s, "hrwffunctions", "*")
-                    result = Load(Of WfFunction)("functions.json").Where(Function(f) SameDistrict(f.DiNo, s(1))).
+                Case verb = "GET" AndAlso Route(segments, "hrwffunctions", "*")
+                    result = Load(Of WfFunction)("functions.json").Where(Function(f) SameDistrict(f.DiNo, segments(1))).
                         Select(Function(f) New HrwfFunctionDto With {.FunctionId = f.FunctionId, .FunctionType = f.FunctionType}).ToList()
-                Case verb = "GET" AndAlso Route(s, "hrrqrequests", "search")
+                Case verb = "GET" AndAlso Route(segments, "hrrqrequests", "search")
                     result = Search(JsonConvert.DeserializeObject(Of HRRQAddPosRqSearchParmsDto)(body, JsonSettings), Load(Of StoredRequest)(RequestsFile))
-                Case verb = "GET" AndAlso Route(s, "hrrqrequests", "*", "*")
-                    Dim req = Find(Load(Of StoredRequest)(RequestsFile), s(1), s(2))
+                Case verb = "GET" AndAlso Route(segments, "hrrqrequests", "*", "*")
+                    Dim req = Find(Load(Of StoredRequest)(RequestsFile), segments(1), segments(2))
                     If req IsNot Nothing Then result = ToDto(req)
-                Case verb = "POST" AndAlso Route(s, "hrrqrequests", "*")
-                    result = AddRequest(s(1), body)
-                Case verb = "PUT" AndAlso Route(s, "hrrqrequests", "updateheader", "*")
+                Case verb = "POST" AndAlso Route(segments, "hrrqrequests", "*")
+                    result = AddRequest(segments(1), body)
+                Case verb = "PUT" AndAlso Route(segments, "hrrqrequests", "updateheader", "*")
                     Dim header = JsonConvert.DeserializeObject(Of HRRQRequestForUpdateHeaderDto)(body, JsonSettings)
-                    result = UpdateRequest(s(2), header.WfReqNo.ToString(), body)
-                Case verb = "PUT" AndAlso Route(s, "hrrqrequests", "*", "*")
-                    result = UpdateRequest(s(1), s(2), body)
-                Case verb = "GET" AndAlso Route(s, "hrrqapproute", "*", "*", "*", "*")
+                    result = UpdateRequest(segments(2), header.WfReqNo.ToString(), body)
+                Case verb = "PUT" AndAlso Route(segments, "hrrqrequests", "*", "*")
+                    result = UpdateRequest(segments(1), segments(2), body)
+                Case verb = "GET" AndAlso Route(segments, "hrrqapproute", "*", "*", "*", "*")
                     ' A request with no log (or none at all) has an empty list, not an error.
-                    Dim req = If(Find(Load(Of StoredRequest)(RequestsFile), s(2), s(4)), New StoredRequest With {.DiNo = s(2)})
+                    Dim req = If(Find(Load(Of StoredRequest)(RequestsFile), segments(2), segments(4)), New StoredRequest With {.DiNo = segments(2)})
                     Dim groups = Load(Of RouteGroup)(GroupsFile)
-                    Select Case s(1)
+                    Select Case segments(1)
                         Case "routinghistory"
                             result = RoutingHistory(req, groups)
                         Case "validapprovers"
@@ -72,10 +72,10 @@ Namespace TELTANORNetRestClients.StandIn
         End Function
 
         ''' <summary>True when the path's segments match the pattern ("*" matches any one segment).</summary>
-        Private Function Route(s() As String, ParamArray pattern() As String) As Boolean
-            If s.Length <> pattern.Length Then Return False
-            For i As Integer = 0 To s.Length - 1
-                If pattern(i) <> "*" AndAlso pattern(i) <> s(i) Then Return False
+        Private Function Route(segments() As String, ParamArray pattern() As String) As Boolean
+            If segments.Length <> pattern.Length Then Return False
+            For i As Integer = 0 To segments.Length - 1
+                If pattern(i) <> "*" AndAlso pattern(i) <> segments(i) Then Return False
             Next
             Return True
         End Function
