@@ -131,12 +131,12 @@ Partial Public NotInheritable Class MasterfileDataCache
                 dtStruct = GetStructureAsDataTableExpanded(myInstance, strKey)
                 _internalDS.Tables.Add(dtStruct)
                 Dim SynchronizingMessage As String = "Masterfile Data Cache Start Get: " & GetType(K).Name & " for year: " & year
-                TELTANORGlobal.AddStatus(5, SynchronizingMessage)
+                TELTANORGlobal.AddStatus(TELTANORStatusCategoryEnum.Performance, SynchronizingMessage)
                 sw = Stopwatch.StartNew()
                 myDT = GetMasterFileRecords(String.Empty, year, dtStruct, String.Empty)
                 sw.Stop()
                 SynchronizingMessage = String.Concat("Masterfile Data Cache End Get: " & GetType(K).Name & "*************************", TimeSpan.FromMilliseconds(sw.ElapsedMilliseconds).ToString)
-                TELTANORGlobal.AddStatus(5, SynchronizingMessage)
+                TELTANORGlobal.AddStatus(TELTANORStatusCategoryEnum.Performance, SynchronizingMessage)
             Catch ex As Exception
                 'not kept, so the next call reads again
                 If _internalDS.Tables.CanRemove(dtStruct) Then _internalDS.Tables.Remove(dtStruct)

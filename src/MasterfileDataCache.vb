@@ -91,7 +91,7 @@ Partial Public NotInheritable Class MasterfileDataCache
         'Attempt to store all records in cache
         sw = Stopwatch.StartNew()
         Dim strT As String = "Masterfile Data Cache Start Serialize masterfiles*************************" & TimeSpan.FromMilliseconds(sw.ElapsedMilliseconds).ToString
-        TELTANORGlobal.AddStatus(5, strT)
+        TELTANORGlobal.AddStatus(TELTANORStatusCategoryEnum.Performance, strT)
         Dim t As System.Type = GetType(MasterfileDataCache)
         Dim mems() As MemberInfo = t.GetMembers
         For Each member As MemberInfo In mems
@@ -110,7 +110,7 @@ Partial Public NotInheritable Class MasterfileDataCache
             End If
         Next
         strT = "Masterfile Data Cache Finish Serialize masterfiles*************************" & TimeSpan.FromMilliseconds(sw.ElapsedMilliseconds).ToString
-        TELTANORGlobal.AddStatus(5, strT)
+        TELTANORGlobal.AddStatus(TELTANORStatusCategoryEnum.Performance, strT)
         sw.Stop()
 
     End Sub
@@ -121,7 +121,7 @@ Partial Public NotInheritable Class MasterfileDataCache
         'Attempt to load all records in cache
         sw = Stopwatch.StartNew()
         Dim strT As String = "Masterfile Data Cache Start Serialize masterfiles*************************" & TimeSpan.FromMilliseconds(sw.ElapsedMilliseconds).ToString
-        TELTANORGlobal.AddStatus(5, strT)
+        TELTANORGlobal.AddStatus(TELTANORStatusCategoryEnum.Performance, strT)
         'Get the master cache info first
         MasterfileMasterRecords()
         'Now attemp to get all other records from Binary Serialized files
@@ -143,7 +143,7 @@ Partial Public NotInheritable Class MasterfileDataCache
             End If
         Next
         strT = "Masterfile Data Cache Finish Serialize masterfiles*************************" & TimeSpan.FromMilliseconds(sw.ElapsedMilliseconds).ToString
-        TELTANORGlobal.AddStatus(5, strT)
+        TELTANORGlobal.AddStatus(TELTANORStatusCategoryEnum.Performance, strT)
         sw.Stop()
 
     End Sub
@@ -161,7 +161,7 @@ Partial Public NotInheritable Class MasterfileDataCache
         '**-++ Start the clock
 
         Dim strT As String = "Masterfile Refresh Data Cache *************************" & TimeSpan.FromMilliseconds(sw.ElapsedMilliseconds).ToString
-        TELTANORGlobal.AddStatus(5, strT)
+        TELTANORGlobal.AddStatus(TELTANORStatusCategoryEnum.Performance, strT)
         'First check the index table for modified objects
         MasterfileMasterRecords()
         'Now check if it is necessary to refresh cache
@@ -202,7 +202,7 @@ Partial Public NotInheritable Class MasterfileDataCache
             End If
         Next
         strT = "Masterfile Data Refresh Cache Finish*************************" & TimeSpan.FromMilliseconds(sw.ElapsedMilliseconds).ToString
-        TELTANORGlobal.AddStatus(5, strT)
+        TELTANORGlobal.AddStatus(TELTANORStatusCategoryEnum.Performance, strT)
         sw.Stop()
 
     End Sub
