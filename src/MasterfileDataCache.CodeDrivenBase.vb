@@ -77,8 +77,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                         Dim dr As DataRow = rows(0)
                         ' The typed object is rebuilt from the string held in the STR_DllRecord
                         ' column of the cached row.
-                        Dim odll As K = MasterfileDataCache.MasterfileBaseClass(Of T, K).GetDLLObjectFromString(dr(MasterfileDataCache.STR_DllRecord).ToString)
-                        Return odll
+                        Return MasterfileDataCache.MasterfileBaseClass(Of T, K).GetDLLObjectFromString(dr(MasterfileDataCache.STR_DllRecord).ToString)
                     End If
                 End With
             Catch ex As Exception
@@ -562,8 +561,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                     Dim rows() As DataRow = .Tables(sKey).Select(f)
                     If rows.Length > 0 Then
                         Dim dr As DataRow = rows(0)
-                        Dim odll As K = MasterfileDataCache.MasterfileBaseClass(Of T, K).GetDLLObjectFromString(dr(MasterfileDataCache.STR_DllRecord).ToString)
-                        Return odll
+                        Return MasterfileDataCache.MasterfileBaseClass(Of T, K).GetDLLObjectFromString(dr(MasterfileDataCache.STR_DllRecord).ToString)
                     End If
                 End With
             Catch ex As Exception

@@ -109,8 +109,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                     If rows.Length > 0 Then
                         ' Only the first matching row is used, and the record is rebuilt from the
                         ' string stored in its DLL record column.
-                        Dim rowDll As K = GetDLLObjectFromString(rows(0)(STR_DllRecord).ToString)
-                        Return rowDll
+                        Return GetDLLObjectFromString(rows(0)(STR_DllRecord).ToString)
                     End If
                 End With
             Catch ex As Exception

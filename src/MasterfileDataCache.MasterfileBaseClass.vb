@@ -533,8 +533,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                                     fType = f.FieldType
                                     If fType.IsArray Then
                                         Try
-                                            Dim tempValue As Object = f.GetValue(dll)
-                                            Dim fieldValue As Array = tempValue
+                                            Dim fieldValue As Array = f.GetValue(dll)
                                             Dim ocount As Integer = fieldValue.Length
                                             For idx As Integer = 0 To ocount - 1
                                                 ' Array fields are spread over numbered columns. A

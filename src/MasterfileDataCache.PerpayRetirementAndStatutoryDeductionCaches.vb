@@ -321,9 +321,7 @@ Partial Public NotInheritable Class MasterfileDataCache
 
                     Dim result As DataRow() = secondaryDT.Select(SELECT_STRING)
                     If result.Length > 0 Then
-                        Dim obj As Databases.PERPAY.M_STA_DED_PROFLE
-                        obj = GetDLLObjectFromString(result(0)(STR_DllRecord).ToString())
-                        Return obj
+                        Return GetDLLObjectFromString(result(0)(STR_DllRecord).ToString())
                     End If
                 End With
             Catch ex As Exception

@@ -93,8 +93,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                                             Tp = fld.FieldType
                                             If Tp.IsArray Then
                                                 Try
-                                                    Dim ArrayVal As Object = fld.GetValue(scheduleRecord)
-                                                    Dim ArrayAsArray As Array = CType(ArrayVal, Array)
+                                                    Dim ArrayAsArray As Array = CType(fld.GetValue(scheduleRecord), Array)
                                                     Dim AHigh As Integer = ArrayAsArray.Length
                                                     For cnt As Integer = 0 To AHigh - 1
                                                         ' Each array element gets its own column named after

@@ -105,8 +105,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                                         ' elements already copied stay in the row.
                                         If fieldType.IsArray Then
                                             Try
-                                                Dim _array As Object = nextField.GetValue(_dataRecord)
-                                                Dim valueArray As Array = CType(_array, Array)
+                                                Dim valueArray As Array = CType(nextField.GetValue(_dataRecord), Array)
                                                 Dim len As Integer = valueArray.Length
                                                 For J As Integer = 0 To len - 1
                                                     NewRow(nextField.Name & "_" & (J + 1).ToString()) = valueArray.GetValue(J)
@@ -288,8 +287,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                 If rows.Length > 0 Then
                     ' Only the first matching row is used when several match. The record is
                     ' rebuilt from the stored raw text, not from the row's columns.
-                    Dim dllRecord As PERPAY.D_SCHED_MATRIX = GetDLLObjectFromString(rows(0)(STR_DllRecord).ToString())
-                    Return dllRecord
+                    Return GetDLLObjectFromString(rows(0)(STR_DllRecord).ToString())
                 End If
                 DS = Nothing
             Catch ex As Exception

@@ -798,8 +798,7 @@ Public Class MasterfileRecordBase
                                                                               Reflection.BindingFlags.Static Or Reflection.BindingFlags.Public)
 
             Dim params As Object() = New Object() {EntryPoint.MFSocketProxy.ServerDataType}
-            Dim returnVal As Integer = CInt(getSizeMethod.Invoke(Nothing, params))
-            Return returnVal
+            Return CInt(getSizeMethod.Invoke(Nothing, params))
         End Get
     End Property
 

@@ -37,8 +37,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                     End If
                     Dim myRows() As DataRow = .Tables(strY).Select(strFilter)
                     If myRows.Length > 0 Then
-                        Dim myFoundRec = GetDLLObjectFromString(myRows(0)(STR_DllRecord).ToString)
-                        Return myFoundRec
+                        Return GetDLLObjectFromString(myRows(0)(STR_DllRecord).ToString)
                     End If
                 End With
 

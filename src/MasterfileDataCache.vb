@@ -299,8 +299,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                     If fieldType.IsArray Then
                         Try
                             Dim elemType As Type = fieldType.GetElementType
-                            Dim fieldValue As Object = fld.GetValue(obj)
-                            Dim arr As Array = CType(fieldValue, Array)
+                            Dim arr As Array = CType(fld.GetValue(obj), Array)
                             Dim arrLen As Integer = arr.Length
                             For j As Integer = 0 To arrLen - 1
                                 dt.Columns.Add(fld.Name & "_" & (j + 1).ToString, elemType)
