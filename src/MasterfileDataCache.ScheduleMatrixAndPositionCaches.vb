@@ -203,7 +203,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                 ' columns. The filtered rows are then imported into it, so the cache itself is
                 ' never changed.
                 Dim dt As New DataTable
-                dt = CType(_mySingleton._internalDS.Tables(strDistFYKey).Copy, DataTable)
+                dt = _mySingleton._internalDS.Tables(strDistFYKey).Copy
                 dt.Clear()
                 ' This setting applies only to the copy, which affects the sort below. The Select
                 ' runs against the cached table under its own setting.
@@ -370,7 +370,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                     _mySingleton.GetRecordsFromDatabaseForDistrictYear(dist, year)
                 End If
                 Dim dt As New DataTable
-                dt = CType(_mySingleton._internalDS.Tables(strDistFYKey).Copy, DataTable)
+                dt = _mySingleton._internalDS.Tables(strDistFYKey).Copy
                 dt.Clear()
                 dt.CaseSensitive = True
                 ' The filter is built by joining the given values as text, so each value must
