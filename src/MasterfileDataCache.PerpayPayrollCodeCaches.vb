@@ -41,34 +41,34 @@ Partial Public NotInheritable Class MasterfileDataCache
 
 			Try
 
-				Dim c As New DataTable
-				c = PERPAY_M_PAY_SCHEDULE_CACHE.GetLinkedPaySchedules(Dist, Year, False, False)
+				Dim linkedSchedules As New DataTable
+				linkedSchedules = PERPAY_M_PAY_SCHEDULE_CACHE.GetLinkedPaySchedules(Dist, Year, False, False)
 
 				Dim Row As DataRow
 				If IncludeBlankLine Then
-					Row = c.NewRow
+					Row = linkedSchedules.NewRow
 					' The blank entry's value is CodeLength spaces; for a length of 2 that is
 					' two spaces. Its displayed texts are empty, so it shows as an empty line.
 					Row(STR_ComboCode) = New String(" "c, CodeLength)
 					Row(STR_ComboName) = ""                     'Now, display name and value are the same, make it so the display is not the same
 					Row(STR_DisplayCodeFirst) = "" 'Now, display name and value are the same, make it so the display is not the same
 					Row(STR_DisplayNameFirst) = "" 'Now, display name and value are the same, make it so the display is not the same
-					c.Rows.Add(Row)
+					linkedSchedules.Rows.Add(Row)
 				End If
 				' The zero code is added only when the list has no all-zero code already, so
 				' the entry is never duplicated.
 				If IncludeZeroCode Then
-					Dim UnknownCode As String = New String("0"c, CodeLength)
-					Dim Selection As String = CodeSpec.CodeFieldName & " = '" & UnknownCode & "'"
-					Dim rows() As DataRow = c.Select(Selection)
+					Dim zeroCode As String = New String("0"c, CodeLength)
+					Dim Selection As String = CodeSpec.CodeFieldName & " = '" & zeroCode & "'"
+					Dim rows() As DataRow = linkedSchedules.Select(Selection)
 					If ((rows Is Nothing) OrElse rows.Length <= 0) Then
 
-						Row = c.NewRow
-						Row(STR_ComboCode) = UnknownCode
+						Row = linkedSchedules.NewRow
+						Row(STR_ComboCode) = zeroCode
 						Row(STR_ComboName) = STR_NOCODE
-						Row(STR_DisplayCodeFirst) = UnknownCode & " - NO CODE"
-						Row(STR_DisplayNameFirst) = "NO CODE - (" & UnknownCode & ")"
-						c.Rows.Add(Row)
+						Row(STR_DisplayCodeFirst) = zeroCode & " - NO CODE"
+						Row(STR_DisplayNameFirst) = "NO CODE - (" & zeroCode & ")"
+						linkedSchedules.Rows.Add(Row)
 					End If
 				End If
 
@@ -82,25 +82,25 @@ Partial Public NotInheritable Class MasterfileDataCache
 					End If
 					' The control binds through the table's DefaultView, so sorting the view
 					' sets the order shown without reordering the rows.
-					c.DefaultView.Sort = SortField & " ASC"
+					linkedSchedules.DefaultView.Sort = SortField & " ASC"
 
 				Catch ex As Exception
 				End Try
 
 				' Setting DataSource resets the selection, so the current value is saved here
 				' and put back at the end of the binding.
-				Dim RowIndex As String = ""
+				Dim selectedValue As String = ""
 
 				Try
 					If Not IsNothing(ctl.SelectedValue) Then
-						RowIndex = ctl.SelectedValue.ToString
+						selectedValue = ctl.SelectedValue.ToString
 					End If
 				Catch ex As Exception
 				End Try
 
 				Try
 					With ctl
-						.DataSource = c
+						.DataSource = linkedSchedules
 						If display = MasterfileDataCache.DisplayMode.CodeFirst Then
 							.DisplayMember = STR_DisplayCodeFirst
 						Else
@@ -109,7 +109,7 @@ Partial Public NotInheritable Class MasterfileDataCache
 						' ValueMember must be set before SelectedValue, otherwise the saved
 						' value could not be matched against the codes.
 						.ValueMember = STR_ComboCode
-						.SelectedValue = RowIndex
+						.SelectedValue = selectedValue
 					End With
 				Catch ex As Exception
 				End Try
@@ -139,9 +139,9 @@ Partial Public NotInheritable Class MasterfileDataCache
 
 			Try
 
-				Dim Northing As New DataTable
-				Northing = PERPAY_M_PAY_SCHEDULE_CACHE.GetLinkedPaySchedules(Dist, Year, False, False)
-				With Northing
+				Dim linkedSchedules As New DataTable
+				linkedSchedules = PERPAY_M_PAY_SCHEDULE_CACHE.GetLinkedPaySchedules(Dist, Year, False, False)
+				With linkedSchedules
 					Dim Selection As String = ""
 					' The code is padded to the stored width before matching. With length 2
 					' and '0' padding on the left, "5" becomes "05". A code longer than
@@ -151,7 +151,7 @@ Partial Public NotInheritable Class MasterfileDataCache
 					Else
 						Selection = "ComboCode = '" & Code.PadLeft(CodeLength, CodePaddingChar) & "'"
 					End If
-					Dim rows() As DataRow = Northing.Select(Selection)
+					Dim rows() As DataRow = linkedSchedules.Select(Selection)
 					If rows.Length > 0 Then
 						' Only the first matching row is used if several share the code.
 						Return GetDLLObjectFromString(rows(0)(STR_DllRecord).ToString)
@@ -723,7 +723,7 @@ Partial Public NotInheritable Class MasterfileDataCache
 				End If
 			Catch ex As Exception
 			End Try
-			Dim xtra As DataTable = Nothing
+			Dim structureTable As DataTable = Nothing
 			Try
 				Dim t As Type = GetType(PERPAY.D_PC_SCHEDULE)
 				Dim masterfileRetriever As IMasterfileRetriever _
@@ -735,13 +735,13 @@ Partial Public NotInheritable Class MasterfileDataCache
 				If GettingAllMasterfiles Then
 					newDTKey = GetAllKey()
 				End If
-				xtra = GetStructureAsDataTableExpanded(masterfileRetriever _
+				structureTable = GetStructureAsDataTableExpanded(masterfileRetriever _
 				, newDTKey)
-				Me._internalDS.Tables.Add(xtra)
-				returnDT = GetScheduleRecords(dist, year, xtra)
+				Me._internalDS.Tables.Add(structureTable)
+				returnDT = GetScheduleRecords(dist, year, structureTable)
 			Catch ex As Exception
 				'not kept, so the next call reads again
-				If Me._internalDS.Tables.CanRemove(xtra) Then Me._internalDS.Tables.Remove(xtra)
+				If Me._internalDS.Tables.CanRemove(structureTable) Then Me._internalDS.Tables.Remove(structureTable)
 			End Try
 			Return returnDT
 		End Function
@@ -811,14 +811,14 @@ Partial Public NotInheritable Class MasterfileDataCache
 			' _resultDT, which is this same table unless something replaces it during the
 			' wait.
 			_resultDT = newDataTable
-			Dim dn As String = GetType(TELTANORSystem.Databases.PERPAY.D_PC_SCHEDULE).DeclaringType.Name
-			Dim mn As String = GetType(TELTANORSystem.Databases.PERPAY.D_PC_SCHEDULE).Name
-			Dim srcServer As New ServerTaskInfo("QQCC", "QCC", "XDS")
+			Dim dbName As String = GetType(TELTANORSystem.Databases.PERPAY.D_PC_SCHEDULE).DeclaringType.Name
+			Dim tableName As String = GetType(TELTANORSystem.Databases.PERPAY.D_PC_SCHEDULE).Name
+			Dim serverTask As New ServerTaskInfo("QQCC", "QCC", "XDS")
 			With MFSocketProxy
 				Try
-					.SendCommand(srcServer _
-										, New ServerCommandInfo(srcServer, "05", "01", "00", "Y", args _
-										, dn, mn _
+					.SendCommand(serverTask _
+										, New ServerCommandInfo(serverTask, "05", "01", "00", "Y", args _
+										, dbName, tableName _
 										, 0, 0))
 				Catch ex As Exception
 					' A failed send ends the request as a timeout does, and the caller sees the error.
