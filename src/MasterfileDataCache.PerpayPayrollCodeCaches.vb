@@ -450,7 +450,6 @@ Partial Public NotInheritable Class MasterfileDataCache
 
 		Protected Overrides ReadOnly Property CodeSpecInt() As MasterfileCodeSpec
 			Get
-				Dim dllo As New PERPAY.M_PAY_NAME("")
 				Return New MasterfileCodeSpec(6, " "c, True, "Paynam", "", "", "Yr", "Payroll Name")
 			End Get
 		End Property
