@@ -29,11 +29,11 @@ Partial Public NotInheritable Class MasterfileDataCache
                     ' strNum_Recs is the number of fixed-size records packed into strInfo. Record
                     ' n starts at 1 + (n - 1) * RecordSize. With RecordSize 200, record 3 starts
                     ' at 401.
-                    Dim intEndpointPosition As Integer = CInt(MH.strNum_Recs)
+                    Dim intRecs As Integer = CInt(MH.strNum_Recs)
 
-                    If intEndpointPosition > 0 Then
+                    If intRecs > 0 Then
 
-                        For reccnt As Integer = 1 To intEndpointPosition
+                        For reccnt As Integer = 1 To intRecs
                             Dim dllRecord As String = Mid(strInfo, intPosition, RecordSize)
 
                             Dim scheduleRecord As PERPAY.D_PC_SCHEDULE = GetDLLObjectFromString(dllRecord)
@@ -200,8 +200,8 @@ Partial Public NotInheritable Class MasterfileDataCache
                     newTable.TableName = GetDistFYKey(dist, year)
                     ' Single quotes are doubled for the filter expression, so "O'B" becomes
                     ' "O''B".
-                    Dim frm As String = CodeSpec.DistFieldName + " = '" + Replace(dist, "'", "''") + "' AND " + CodeSpec.YearFieldName + " = '" + Replace(year, "'", "''") + "'"
-                    Dim foundRows() As DataRow = _mySingleton._internalDS.Tables(GetAllKey()).Select(frm)
+                    Dim filter As String = CodeSpec.DistFieldName + " = '" + Replace(dist, "'", "''") + "' AND " + CodeSpec.YearFieldName + " = '" + Replace(year, "'", "''") + "'"
+                    Dim foundRows() As DataRow = _mySingleton._internalDS.Tables(GetAllKey()).Select(filter)
                     For Each fRow As DataRow In foundRows
                         Try
                             newTable.ImportRow(fRow)
@@ -222,13 +222,13 @@ Partial Public NotInheritable Class MasterfileDataCache
             Dim scheduleTable As DataTable = Nothing
             Try
                 Dim t As Type = GetType(PERPAY.D_PC_SCHEDULE)
-                Dim rTrvr As IMasterfileRetriever = DirectCast(Activator.CreateInstance(t, String.Empty), IMasterfileRetriever)
+                Dim retriever As IMasterfileRetriever = DirectCast(Activator.CreateInstance(t, String.Empty), IMasterfileRetriever)
 
-                Dim strExpand As String = GetDistFYKey(dist, year)
+                Dim tableKey As String = GetDistFYKey(dist, year)
                 ' When all masterfiles are being loaded, the new table is named with the all key
                 ' instead of the district/year key.
-                If GettingAllMasterfiles = True Then strExpand = GetAllKey()
-                scheduleTable = GetStructureAsDataTableExpanded(rTrvr, strExpand)
+                If GettingAllMasterfiles = True Then tableKey = GetAllKey()
+                scheduleTable = GetStructureAsDataTableExpanded(retriever, tableKey)
                 _internalDS.Tables.Add(scheduleTable)
                 resultDT = GetScheduleRecords(dist, year, scheduleTable)
 
@@ -254,44 +254,44 @@ Partial Public NotInheritable Class MasterfileDataCache
             EntryPoint.MFSCB.SuppressStatus = True
 
 
-            Dim newModelNumber As String = ""
+            Dim args As String = ""
             Try
                 ' The request key is 90 blanks. Mid is 1-based. The district goes in positions
                 ' 81-82, the year in 87-88 and the sequence in 89-90.
-                newModelNumber = newModelNumber.PadRight(90, " "c)
+                args = args.PadRight(90, " "c)
                 If _mySingleton.TypeOfMasterfile = MasterfileType.DistrictDriven Then
                     ' A 3-character district keeps its last two characters ("012" becomes "12"). A
                     ' shorter one is left-padded ("7" becomes "07").
                     If District.Length = 3 Then
-                        Mid(newModelNumber, 81, 2) = Mid(District, 2, 2)
+                        Mid(args, 81, 2) = Mid(District, 2, 2)
                     Else
-                        Mid(newModelNumber, 81, 2) = District.PadLeft(2, "0"c)
+                        Mid(args, 81, 2) = District.PadLeft(2, "0"c)
                     End If
                 End If
                 If _mySingleton.TypeOfMasterfile = MasterfileType.DistrictYearDriven Then
                     If District.Length = 3 Then
-                        Mid(newModelNumber, 81, 2) = Mid(District, 2, 2)
+                        Mid(args, 81, 2) = Mid(District, 2, 2)
                     Else
-                        Mid(newModelNumber, 81, 2) = District.PadLeft(2, "0"c)
+                        Mid(args, 81, 2) = District.PadLeft(2, "0"c)
                     End If
                     ' We just want to use year before 2000.
                     If Year.Length = 4 Then
                         ' A 4-digit year keeps only its last two digits ("2019" becomes "19").
-                        Mid(newModelNumber, 87, 2) = Mid(Year, 3, 2)
+                        Mid(args, 87, 2) = Mid(Year, 3, 2)
                     Else
-                        Mid(newModelNumber, 87, 2) = Year
+                        Mid(args, 87, 2) = Year
                     End If
 
                 End If
                 If _mySingleton.TypeOfMasterfile = MasterfileType.YearDriven Then
                     ' We just want to use year before 2000.
                     If Year.Length = 4 Then
-                        Mid(newModelNumber, 87, 2) = Mid(Year, 3, 2)
+                        Mid(args, 87, 2) = Mid(Year, 3, 2)
                     Else
-                        Mid(newModelNumber, 87, 2) = Year
+                        Mid(args, 87, 2) = Year
                     End If
                 End If
-                Mid(newModelNumber, 89, 2) = "00"
+                Mid(args, 89, 2) = "00"
 
 
             Catch ex As Exception
@@ -303,8 +303,8 @@ Partial Public NotInheritable Class MasterfileDataCache
             ' Set before the command is sent, because the callback adds rows to _resultDT as data
             ' arrives.
             _resultDT = newDataTable
-            Dim authAsm As String = GetType(PERPAY.D_SCHEDULE).DeclaringType.Name
-            Dim authTbl As String = GetType(PERPAY.D_SCHEDULE).Name
+            Dim dbName As String = GetType(PERPAY.D_SCHEDULE).DeclaringType.Name
+            Dim tableName As String = GetType(PERPAY.D_SCHEDULE).Name
             Dim scInfo As New ServerTaskInfo(
                      "QQCC",
                      "QCC",
@@ -313,7 +313,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                 Try
                     .SendCommand(scInfo,
                               New ServerCommandInfo(scInfo,
-                          "05", "01", "00", "Y", newModelNumber, authAsm, authTbl, 0, 0))
+                          "05", "01", "00", "Y", args, dbName, tableName, 0, 0))
                 Catch ex As Exception
                     ' A failed send ends the request as a timeout does, and the caller sees the error.
                     HandleScheduleTimeout(Nothing)
