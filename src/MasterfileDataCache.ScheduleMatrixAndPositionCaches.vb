@@ -36,24 +36,24 @@ Partial Public NotInheritable Class MasterfileDataCache
                     If numRecs > 0 Then
                         For i As Integer = 1 To numRecs
                             Dim DllStringRec As String = Strings.Mid(strInfo, Offset, RecordSize)
-                            Dim _dataRecord As TELTANORSystem.Databases.PERPAY.D_PC_SCHEDULE = GetDLLObjectFromString(DllStringRec)
+                            Dim dataRecord As TELTANORSystem.Databases.PERPAY.D_PC_SCHEDULE = GetDLLObjectFromString(DllStringRec)
                             ' Only records whose ModelNo is "00" become rows. Other records are
                             ' read and then dropped.
-                            If _dataRecord.ModelNo = "00" Then
+                            If dataRecord.ModelNo = "00" Then
                                 Dim NewRow As DataRow = _resultDT.NewRow()
                                 ' CodeSpec field names are looked up by reflection, so they must
                                 ' match public field names on the record type exactly. The
                                 ' district and year lookups are skipped when their names are
                                 ' empty, leaving those columns blank.
-                                Dim CodeValue As Object = _dataRecord.GetType().GetField(CodeSpec.CodeFieldName).GetValue(_dataRecord)
-                                Dim DescValue As Object = _dataRecord.GetType().GetField(CodeSpec.DescFieldName).GetValue(_dataRecord)
+                                Dim CodeValue As Object = dataRecord.GetType().GetField(CodeSpec.CodeFieldName).GetValue(dataRecord)
+                                Dim DescValue As Object = dataRecord.GetType().GetField(CodeSpec.DescFieldName).GetValue(dataRecord)
                                 Dim DistValue As Object = Nothing
                                 If CodeSpec.DistFieldName <> "" Then
-                                    DistValue = _dataRecord.GetType().GetField(CodeSpec.DistFieldName).GetValue(_dataRecord)
+                                    DistValue = dataRecord.GetType().GetField(CodeSpec.DistFieldName).GetValue(dataRecord)
                                 End If
                                 Dim YearValue As Object = Nothing
                                 If CodeSpec.YearFieldName <> "" Then
-                                    YearValue = _dataRecord.GetType().GetField(CodeSpec.YearFieldName).GetValue(_dataRecord)
+                                    YearValue = dataRecord.GetType().GetField(CodeSpec.YearFieldName).GetValue(dataRecord)
                                 End If
                                 Dim strCodeValue As String = String.Empty
                                 Dim strDescValue As String = String.Empty
@@ -105,7 +105,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                                         ' elements already copied stay in the row.
                                         If fieldType.IsArray Then
                                             Try
-                                                Dim valueArray As Array = CType(nextField.GetValue(_dataRecord), Array)
+                                                Dim valueArray As Array = CType(nextField.GetValue(dataRecord), Array)
                                                 Dim len As Integer = valueArray.Length
                                                 For J As Integer = 0 To len - 1
                                                     NewRow(nextField.Name & "_" & (J + 1).ToString()) = valueArray.GetValue(J)
@@ -115,7 +115,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                                             End Try
 
                                         Else
-                                            NewRow(nextField.Name) = nextField.GetValue(_dataRecord)
+                                            NewRow(nextField.Name) = nextField.GetValue(dataRecord)
                                         End If
                                     Next
                                 End If
@@ -208,8 +208,8 @@ Partial Public NotInheritable Class MasterfileDataCache
                 ' This setting applies only to the copy, which affects the sort below. The Select
                 ' runs against the cached table under its own setting.
                 dt.CaseSensitive = True
-                Dim _selectText = "SsDiNo= '" + dist + "'and SsYrNo= '" + year + "' and SsNo= '" + SalarySchedule + "' and SsModelNo= '" + ModelNo + "'"
-                Dim rowstemp = _mySingleton._internalDS.Tables(strDistFYKey).Select(_selectText)
+                Dim selectText = "SsDiNo= '" + dist + "'and SsYrNo= '" + year + "' and SsNo= '" + SalarySchedule + "' and SsModelNo= '" + ModelNo + "'"
+                Dim rowstemp = _mySingleton._internalDS.Tables(strDistFYKey).Select(selectText)
                 For Each row As DataRow In rowstemp
                     Try
                         dt.ImportRow(row)
@@ -282,8 +282,8 @@ Partial Public NotInheritable Class MasterfileDataCache
                 ' Range is right-padded to 4 with spaces to match how this cache stores range
                 ' codes, so "12" is matched as "12  ". Range is not checked for empty like the
                 ' other keys.
-                Dim _selectText = "SsDiNo= '" + dist + "'and SsYrNo= '" + year + "' and SsNo= '" + SalarySchedule + "' and SSRange= '" + Range.PadRight(4, " "c) + "' and SsModelNo= '" + ModelNo + "'"
-                Dim rows = DS.Tables(strDistFYKey).Select(_selectText)
+                Dim selectText = "SsDiNo= '" + dist + "'and SsYrNo= '" + year + "' and SsNo= '" + SalarySchedule + "' and SSRange= '" + Range.PadRight(4, " "c) + "' and SsModelNo= '" + ModelNo + "'"
+                Dim rows = DS.Tables(strDistFYKey).Select(selectText)
                 If rows.Length > 0 Then
                     ' Only the first matching row is used when several match. The record is
                     ' rebuilt from the stored raw text, not from the row's columns.
@@ -375,8 +375,8 @@ Partial Public NotInheritable Class MasterfileDataCache
                 dt.CaseSensitive = True
                 ' The filter is built by joining the given values as text, so each value must
                 ' match the stored column text exactly, including any padding.
-                Dim _selectText = "PraDiNo= '" + dist + "'and PraYrNo= '" + year + "' and PraSsNo= '" + SalarySchedule + "' and PraModelNo= '" + ModelNo + "'"
-                Dim rowstemp = _mySingleton._internalDS.Tables(strDistFYKey).Select(_selectText)
+                Dim selectText = "PraDiNo= '" + dist + "'and PraYrNo= '" + year + "' and PraSsNo= '" + SalarySchedule + "' and PraModelNo= '" + ModelNo + "'"
+                Dim rowstemp = _mySingleton._internalDS.Tables(strDistFYKey).Select(selectText)
                 For Each row As DataRow In rowstemp
                     Try
                         dt.ImportRow(row)
