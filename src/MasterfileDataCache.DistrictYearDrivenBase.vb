@@ -521,7 +521,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                 Dim retrieverType As Type = GetType(K)
 
                 'Use Activator to create an instance
-                Dim cacheUtilinstance As IMasterfileRetriever = DirectCast(System.Activator.CreateInstance(retrieverType, New Object() {String.Empty}), IMasterfileRetriever)
+                Dim retriever As IMasterfileRetriever = DirectCast(System.Activator.CreateInstance(retrieverType, New Object() {String.Empty}), IMasterfileRetriever)
 
                 Dim key As String = GetDistFYKey(dist, year)
                 ' When GetAll is running, the table is registered under the all-key so that GetAll
@@ -529,7 +529,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                 If GettingAllMasterfiles Then
                     key = GetAllKey()
                 End If
-                structureTable = GetStructureAsDataTableExpanded(cacheUtilinstance, key)
+                structureTable = GetStructureAsDataTableExpanded(retriever, key)
                 ' Callers read the result through Tables(key), not through the return value. This
                 ' table must therefore be added under the same key they compute, and it is added
                 ' before the records are fetched.

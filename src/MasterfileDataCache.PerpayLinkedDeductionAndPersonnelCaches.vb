@@ -310,8 +310,8 @@ Partial Public NotInheritable Class MasterfileDataCache
                         ' schedule code is space-padded to eight. For example, district "7",
                         ' year "9" and schedule "A1" match DiNo "07", YrNo "09" and XxNo "A1"
                         ' followed by six spaces.
-                        Dim GodFatherFilter As String = "DiNo= '" & dist.PadLeft(2, "0"c) & "' and YrNo= '" & year.PadLeft(2, "0"c) & "' and XxNo= '" & dr("MdsDedSched").ToString.PadRight(8, " "c) & "' and RecID= 'DS'"
-                        Dim Dview As New DataView(CountyLink, GodFatherFilter, "RecID", DataViewRowState.CurrentRows)
+                        Dim countyLinkFilter As String = "DiNo= '" & dist.PadLeft(2, "0"c) & "' and YrNo= '" & year.PadLeft(2, "0"c) & "' and XxNo= '" & dr("MdsDedSched").ToString.PadRight(8, " "c) & "' and RecID= 'DS'"
+                        Dim Dview As New DataView(CountyLink, countyLinkFilter, "RecID", DataViewRowState.CurrentRows)
                         ' A schedule is imported once if any link matches, however many links
                         ' match it.
                         If Dview.Count > 0 Then
