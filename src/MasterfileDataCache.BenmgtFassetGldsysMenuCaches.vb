@@ -4,10 +4,10 @@ Partial Public NotInheritable Class MasterfileDataCache
         Inherits DistrictDrivenMasterfileBaseClass(Of BENMGT_M_PLAN_CODE_CACHE, TELTANORSystem.Databases.BENMGT.M_PLAN_CODE)
 
         ''' <summary>
-        ''' Gives the plans of a district whose end date is empty or not yet past and that PlanRec's
-        ''' package may assign, ready for a drop-down list.
+        ''' Gives the plans of a district whose end date is empty or not yet past and that the
+        ''' package PackageRec may assign, ready for a drop-down list.
         ''' </summary>
-        Public Shared Function GetAllValidPlansForTodaysDate(ByVal dist As String, ByVal IncludeBlankLine As Boolean, ByVal PlanRec As TELTANORSystem.Databases.BENMGT.M_PACKAGE_CODE) As DataTable
+        Public Shared Function GetAllValidPlansForTodaysDate(ByVal dist As String, ByVal IncludeBlankLine As Boolean, ByVal PackageRec As TELTANORSystem.Databases.BENMGT.M_PACKAGE_CODE) As DataTable
             Dim dtb As DataTable = Nothing
             ' Returns Nothing, not an empty table, when no district is given.
             If String.IsNullOrEmpty(dist) Then Return dtb
@@ -53,7 +53,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                         If Not isZeroDate(EndDate) AndAlso DateAndTime.Today > EndDate Then Continue For
                         ' Plan codes are padded to 4 to match the width of the package's plan
                         ' entries.
-                        If CanAssignPlan(PlanRec, tblrow.Item("BpcPlan").ToString().PadRight(4)) Then resultTable.ImportRow(tblrow)
+                        If CanAssignPlan(PackageRec, tblrow.Item("BpcPlan").ToString().PadRight(4)) Then resultTable.ImportRow(tblrow)
                     Next
                     dtb = resultTable
 
@@ -81,10 +81,10 @@ Partial Public NotInheritable Class MasterfileDataCache
         ''' True when the package's plan list holds code or the $USR entry. Blank entries are
         ''' ignored.
         ''' </summary>
-        Private Shared Function CanAssignPlan(PlanRec As TELTANORSystem.Databases.BENMGT.M_PACKAGE_CODE, code As String) As Boolean
+        Private Shared Function CanAssignPlan(PackageRec As TELTANORSystem.Databases.BENMGT.M_PACKAGE_CODE, code As String) As Boolean
             Try
-                For i As Integer = 0 To UBound(PlanRec.BpkPlan, 1)
-                    Dim tmp As String = PlanRec.BpkPlan(i).Trim
+                For i As Integer = 0 To UBound(PackageRec.BpkPlan, 1)
+                    Dim tmp As String = PackageRec.BpkPlan(i).Trim
                     ' A $USR entry lets the package take any plan, whatever the other entries
                     ' hold.
                     If tmp = "$USR" Then Return True
@@ -96,7 +96,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                 Next
             Catch ex As Exception
             End Try
-            ' Also reached when PlanRec or its BpkPlan array is Nothing, because the exception is
+            ' Also reached when PackageRec or its BpkPlan array is Nothing, because the exception is
             ' swallowed, so no plan passes for such a package.
             Return False
         End Function

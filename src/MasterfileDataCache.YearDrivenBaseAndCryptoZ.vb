@@ -534,7 +534,7 @@ Partial Public NotInheritable Class MasterfileDataCache
             End Get
         End Property
 
-        Public Shared Function GetAllValidPlans(ByVal dist As String, IncludeBlankLine As Boolean, ByVal PlanRec As TELTANORSystem.Databases.BENMGT.M_PACKAGE_CODE) As DataTable
+        Public Shared Function GetAllValidPlans(ByVal dist As String, IncludeBlankLine As Boolean, ByVal PackageRec As TELTANORSystem.Databases.BENMGT.M_PACKAGE_CODE) As DataTable
 
             Dim myDT As DataTable = Nothing
             If String.IsNullOrEmpty(dist) Then
@@ -575,8 +575,8 @@ Partial Public NotInheritable Class MasterfileDataCache
 
                     For Each row As DataRow In _mySingleton._internalDS.Tables(strKey).Rows
 
-                        Dim myStr As String = row("BpcPlan").ToString.PadRight(4, " "c)
-                        If CanAssignPlan(PlanRec, myStr) Then
+                        Dim planCode As String = row("BpcPlan").ToString.PadRight(4, " "c)
+                        If CanAssignPlan(PackageRec, planCode) Then
                             newDT.ImportRow(row)
                         End If
 
