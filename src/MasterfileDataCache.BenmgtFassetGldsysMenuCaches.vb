@@ -477,11 +477,11 @@ Partial Public NotInheritable Class MasterfileDataCache
         Public Shared Function GetLinkedPaySchedules(ByVal dist As String, ByVal year As String, ByVal IncludeBlankLine As Boolean, ByVal SendAll As Boolean) As DataTable
             Dim dtb As New DataTable
             Try
-                Dim DataTable As DataTable = Nothing
+                Dim PaySchedules As DataTable = Nothing
                 ' Returns Nothing, not the empty dtb, when district or year is missing, so callers
                 ' must test for Nothing.
-                If String.IsNullOrEmpty(dist) Then Return DataTable
-                If String.IsNullOrEmpty(year) Then Return DataTable
+                If String.IsNullOrEmpty(dist) Then Return PaySchedules
+                If String.IsNullOrEmpty(year) Then Return PaySchedules
                 Dim key As String = GetYearKey(year)
                 ' The cache here is keyed by year only, so one table serves every district.
                 ' District is applied by the filters below.
