@@ -451,7 +451,7 @@ Partial Public NotInheritable Class MasterfileDataCache
         _MasterfileRecs.Columns.Add("DateTime", System.Type.GetType("System.String"))
         'This class is Shared; Therefore reinstantiated whenever it is called
         AddHandler EntryPoint.MFSCB.NotifyProcessCommand, AddressOf ProcessMasterfileMasterRecords
-        AddHandler EntryPoint.MFSCB.NotifyServerTimeout, AddressOf HandlMasterfileMasterRecordsTimeout
+        AddHandler EntryPoint.MFSCB.NotifyServerTimeout, AddressOf HandleMasterfileMasterRecordsTimeout
         Dim serverTask As New TELTANORSystem.ConstantsAndStructures.TELTANORDataStructures.ServerTaskInfo("QQCC", "QCC", "XDS")
         Try
             Call EntryPoint.MFSocketProxy.SendCommand(serverTask, _
@@ -460,7 +460,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                                                                                                      "M_MASTERFILES", 0, 0))
         Catch ex As Exception
             'A failed send ends the call as a timeout does
-            HandlMasterfileMasterRecordsTimeout(Nothing)
+            HandleMasterfileMasterRecordsTimeout(Nothing)
         End Try
 
         'Wait for the call to be processed
@@ -473,7 +473,7 @@ Partial Public NotInheritable Class MasterfileDataCache
 
         End Try
         Try
-            RemoveHandler EntryPoint.MFSCB.NotifyServerTimeout, AddressOf HandlMasterfileMasterRecordsTimeout
+            RemoveHandler EntryPoint.MFSCB.NotifyServerTimeout, AddressOf HandleMasterfileMasterRecordsTimeout
         Catch ex As Exception
 
         End Try
@@ -534,7 +534,7 @@ Partial Public NotInheritable Class MasterfileDataCache
         End Select
         Return
     End Sub
-    Private Shared Sub HandlMasterfileMasterRecordsTimeout(ByVal sender As Object)
+    Private Shared Sub HandleMasterfileMasterRecordsTimeout(ByVal sender As Object)
 
         Try
             RemoveHandler EntryPoint.MFSCB.NotifyProcessCommand, AddressOf ProcessMasterfileMasterRecords
@@ -542,7 +542,7 @@ Partial Public NotInheritable Class MasterfileDataCache
 
         End Try
         Try
-            RemoveHandler EntryPoint.MFSCB.NotifyServerTimeout, AddressOf HandlMasterfileMasterRecordsTimeout
+            RemoveHandler EntryPoint.MFSCB.NotifyServerTimeout, AddressOf HandleMasterfileMasterRecordsTimeout
         Catch ex As Exception
 
         End Try
