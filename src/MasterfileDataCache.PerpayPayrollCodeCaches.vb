@@ -180,7 +180,6 @@ Partial Public NotInheritable Class MasterfileDataCache
 
 		Public Sub New()
 			MyBase.New()
-			Return
 		End Sub
 
 #End Region
@@ -209,7 +208,6 @@ Partial Public NotInheritable Class MasterfileDataCache
 
 		Public Sub New()
 			MyBase.New()
-			Return
 		End Sub
 
 #End Region
@@ -238,7 +236,6 @@ Partial Public NotInheritable Class MasterfileDataCache
 
 		Public Sub New()
 			MyBase.New()
-			Return
 		End Sub
 
 #End Region
@@ -267,7 +264,6 @@ Partial Public NotInheritable Class MasterfileDataCache
 
 		Public Sub New()
 			MyBase.New()
-			Return
 		End Sub
 
 #End Region
@@ -296,7 +292,6 @@ Partial Public NotInheritable Class MasterfileDataCache
 
 		Public Sub New()
 			MyBase.New()
-			Return
 		End Sub
 
 #End Region
@@ -325,7 +320,6 @@ Partial Public NotInheritable Class MasterfileDataCache
 
 		Public Sub New()
 			MyBase.New()
-			Return
 		End Sub
 
 #End Region
@@ -354,7 +348,6 @@ Partial Public NotInheritable Class MasterfileDataCache
 
 		Public Sub New()
 			MyBase.New()
-			Return
 		End Sub
 
 #End Region
@@ -383,7 +376,6 @@ Partial Public NotInheritable Class MasterfileDataCache
 
 		Public Sub New()
 			MyBase.New()
-			Return
 		End Sub
 
 #End Region
@@ -412,7 +404,6 @@ Partial Public NotInheritable Class MasterfileDataCache
 
 		Public Sub New()
 			MyBase.New()
-			Return
 		End Sub
 
 #End Region
@@ -441,7 +432,6 @@ Partial Public NotInheritable Class MasterfileDataCache
 
 		Public Sub New()
 			MyBase.New()
-			Return
 		End Sub
 
 #End Region
@@ -530,7 +520,6 @@ Partial Public NotInheritable Class MasterfileDataCache
 
 		Public Sub New()
 			MyBase.New()
-			Return
 		End Sub
 
 #End Region
@@ -559,7 +548,6 @@ Partial Public NotInheritable Class MasterfileDataCache
 
 		Public Sub New()
 			MyBase.New()
-			Return
 		End Sub
 
 #End Region
@@ -588,7 +576,6 @@ Partial Public NotInheritable Class MasterfileDataCache
 
 		Public Sub New()
 			MyBase.New()
-			Return
 		End Sub
 
 #End Region
@@ -617,7 +604,6 @@ Partial Public NotInheritable Class MasterfileDataCache
 
 		Public Sub New()
 			MyBase.New()
-			Return
 		End Sub
 
 #End Region
@@ -646,7 +632,6 @@ Partial Public NotInheritable Class MasterfileDataCache
 
 		Public Sub New()
 			MyBase.New()
-			Return
 		End Sub
 
 #End Region
@@ -677,7 +662,6 @@ Partial Public NotInheritable Class MasterfileDataCache
 
 		Public Sub New()
 			MyBase.New()
-			Return
 		End Sub
 
 #End Region

@@ -532,7 +532,6 @@ Partial Public NotInheritable Class MasterfileDataCache
                 _IsProcessing = False
 
         End Select
-        Return
     End Sub
     Private Shared Sub HandleMasterfileMasterRecordsTimeout(ByVal sender As Object)
 
