@@ -91,7 +91,7 @@ Partial Public NotInheritable Class MasterfileDataCache
         'Attempt to store all records in cache
         sw = Stopwatch.StartNew()
         Dim strT As String = "Masterfile Data Cache Start Serialize masterfiles*************************" & TimeSpan.FromMilliseconds(sw.ElapsedMilliseconds).ToString
-        TELTANORGlobal.AddStatus(5, strT)
+        TELTANORGlobal.AddStatus(TELTANORStatusCategoryEnum.Performance, strT)
         Dim t As System.Type = GetType(MasterfileDataCache)
         Dim mems() As MemberInfo = t.GetMembers
         For Each member As MemberInfo In mems
@@ -110,7 +110,7 @@ Partial Public NotInheritable Class MasterfileDataCache
             End If
         Next
         strT = "Masterfile Data Cache Finish Serialize masterfiles*************************" & TimeSpan.FromMilliseconds(sw.ElapsedMilliseconds).ToString
-        TELTANORGlobal.AddStatus(5, strT)
+        TELTANORGlobal.AddStatus(TELTANORStatusCategoryEnum.Performance, strT)
         sw.Stop()
 
     End Sub
@@ -121,7 +121,7 @@ Partial Public NotInheritable Class MasterfileDataCache
         'Attempt to load all records in cache
         sw = Stopwatch.StartNew()
         Dim strT As String = "Masterfile Data Cache Start Serialize masterfiles*************************" & TimeSpan.FromMilliseconds(sw.ElapsedMilliseconds).ToString
-        TELTANORGlobal.AddStatus(5, strT)
+        TELTANORGlobal.AddStatus(TELTANORStatusCategoryEnum.Performance, strT)
         'Get the master cache info first
         MasterfileMasterRecords()
         'Now attemp to get all other records from Binary Serialized files
@@ -143,7 +143,7 @@ Partial Public NotInheritable Class MasterfileDataCache
             End If
         Next
         strT = "Masterfile Data Cache Finish Serialize masterfiles*************************" & TimeSpan.FromMilliseconds(sw.ElapsedMilliseconds).ToString
-        TELTANORGlobal.AddStatus(5, strT)
+        TELTANORGlobal.AddStatus(TELTANORStatusCategoryEnum.Performance, strT)
         sw.Stop()
 
     End Sub
@@ -161,7 +161,7 @@ Partial Public NotInheritable Class MasterfileDataCache
         '**-++ Start the clock
 
         Dim strT As String = "Masterfile Refresh Data Cache *************************" & TimeSpan.FromMilliseconds(sw.ElapsedMilliseconds).ToString
-        TELTANORGlobal.AddStatus(5, strT)
+        TELTANORGlobal.AddStatus(TELTANORStatusCategoryEnum.Performance, strT)
         'First check the index table for modified objects
         MasterfileMasterRecords()
         'Now check if it is necessary to refresh cache
@@ -202,7 +202,7 @@ Partial Public NotInheritable Class MasterfileDataCache
             End If
         Next
         strT = "Masterfile Data Refresh Cache Finish*************************" & TimeSpan.FromMilliseconds(sw.ElapsedMilliseconds).ToString
-        TELTANORGlobal.AddStatus(5, strT)
+        TELTANORGlobal.AddStatus(TELTANORStatusCategoryEnum.Performance, strT)
         sw.Stop()
 
     End Sub
@@ -299,8 +299,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                     If fieldType.IsArray Then
                         Try
                             Dim elemType As Type = fieldType.GetElementType
-                            Dim fieldValue As Object = fld.GetValue(obj)
-                            Dim arr As Array = CType(fieldValue, Array)
+                            Dim arr As Array = CType(fld.GetValue(obj), Array)
                             Dim arrLen As Integer = arr.Length
                             For j As Integer = 0 To arrLen - 1
                                 dt.Columns.Add(fld.Name & "_" & (j + 1).ToString, elemType)
@@ -452,7 +451,7 @@ Partial Public NotInheritable Class MasterfileDataCache
         _MasterfileRecs.Columns.Add("DateTime", System.Type.GetType("System.String"))
         'This class is Shared; Therefore reinstantiated whenever it is called
         AddHandler EntryPoint.MFSCB.NotifyProcessCommand, AddressOf ProcessMasterfileMasterRecords
-        AddHandler EntryPoint.MFSCB.NotifyServerTimeout, AddressOf HandlMasterfileMasterRecordsTimeout
+        AddHandler EntryPoint.MFSCB.NotifyServerTimeout, AddressOf HandleMasterfileMasterRecordsTimeout
         Dim serverTask As New TELTANORSystem.ConstantsAndStructures.TELTANORDataStructures.ServerTaskInfo("QQCC", "QCC", "XDS")
         Try
             Call EntryPoint.MFSocketProxy.SendCommand(serverTask, _
@@ -461,7 +460,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                                                                                                      "M_MASTERFILES", 0, 0))
         Catch ex As Exception
             'A failed send ends the call as a timeout does
-            HandlMasterfileMasterRecordsTimeout(Nothing)
+            HandleMasterfileMasterRecordsTimeout(Nothing)
         End Try
 
         'Wait for the call to be processed
@@ -474,7 +473,7 @@ Partial Public NotInheritable Class MasterfileDataCache
 
         End Try
         Try
-            RemoveHandler EntryPoint.MFSCB.NotifyServerTimeout, AddressOf HandlMasterfileMasterRecordsTimeout
+            RemoveHandler EntryPoint.MFSCB.NotifyServerTimeout, AddressOf HandleMasterfileMasterRecordsTimeout
         Catch ex As Exception
 
         End Try
@@ -533,9 +532,8 @@ Partial Public NotInheritable Class MasterfileDataCache
                 _IsProcessing = False
 
         End Select
-        Return
     End Sub
-    Private Shared Sub HandlMasterfileMasterRecordsTimeout(ByVal sender As Object)
+    Private Shared Sub HandleMasterfileMasterRecordsTimeout(ByVal sender As Object)
 
         Try
             RemoveHandler EntryPoint.MFSCB.NotifyProcessCommand, AddressOf ProcessMasterfileMasterRecords
@@ -543,7 +541,7 @@ Partial Public NotInheritable Class MasterfileDataCache
 
         End Try
         Try
-            RemoveHandler EntryPoint.MFSCB.NotifyServerTimeout, AddressOf HandlMasterfileMasterRecordsTimeout
+            RemoveHandler EntryPoint.MFSCB.NotifyServerTimeout, AddressOf HandleMasterfileMasterRecordsTimeout
         Catch ex As Exception
 
         End Try

@@ -37,8 +37,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                     End If
                     Dim myRows() As DataRow = .Tables(strY).Select(strFilter)
                     If myRows.Length > 0 Then
-                        Dim myFoundRec = GetDLLObjectFromString(myRows(0)(STR_DllRecord).ToString)
-                        Return myFoundRec
+                        Return GetDLLObjectFromString(myRows(0)(STR_DllRecord).ToString)
                     End If
                 End With
 
@@ -131,12 +130,12 @@ Partial Public NotInheritable Class MasterfileDataCache
                 dtStruct = GetStructureAsDataTableExpanded(myInstance, strKey)
                 _internalDS.Tables.Add(dtStruct)
                 Dim SynchronizingMessage As String = "Masterfile Data Cache Start Get: " & GetType(K).Name & " for year: " & year
-                TELTANORGlobal.AddStatus(5, SynchronizingMessage)
+                TELTANORGlobal.AddStatus(TELTANORStatusCategoryEnum.Performance, SynchronizingMessage)
                 sw = Stopwatch.StartNew()
                 myDT = GetMasterFileRecords(String.Empty, year, dtStruct, String.Empty)
                 sw.Stop()
                 SynchronizingMessage = String.Concat("Masterfile Data Cache End Get: " & GetType(K).Name & "*************************", TimeSpan.FromMilliseconds(sw.ElapsedMilliseconds).ToString)
-                TELTANORGlobal.AddStatus(5, SynchronizingMessage)
+                TELTANORGlobal.AddStatus(TELTANORStatusCategoryEnum.Performance, SynchronizingMessage)
             Catch ex As Exception
                 'not kept, so the next call reads again
                 If _internalDS.Tables.CanRemove(dtStruct) Then _internalDS.Tables.Remove(dtStruct)
@@ -535,7 +534,7 @@ Partial Public NotInheritable Class MasterfileDataCache
             End Get
         End Property
 
-        Public Shared Function GetAllValidPlans(ByVal dist As String, IncludeBlankLine As Boolean, ByVal PlanRec As TELTANORSystem.Databases.BENMGT.M_PACKAGE_CODE) As DataTable
+        Public Shared Function GetAllValidPlans(ByVal dist As String, IncludeBlankLine As Boolean, ByVal PackageRec As TELTANORSystem.Databases.BENMGT.M_PACKAGE_CODE) As DataTable
 
             Dim myDT As DataTable = Nothing
             If String.IsNullOrEmpty(dist) Then
@@ -576,8 +575,8 @@ Partial Public NotInheritable Class MasterfileDataCache
 
                     For Each row As DataRow In _mySingleton._internalDS.Tables(strKey).Rows
 
-                        Dim myStr As String = row("BpcPlan").ToString.PadRight(4, " "c)
-                        If CanAssignPlan(PlanRec, myStr) Then
+                        Dim planCode As String = row("BpcPlan").ToString.PadRight(4, " "c)
+                        If CanAssignPlan(PackageRec, planCode) Then
                             newDT.ImportRow(row)
                         End If
 

@@ -109,8 +109,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                     If rows.Length > 0 Then
                         ' Only the first matching row is used, and the record is rebuilt from the
                         ' string stored in its DLL record column.
-                        Dim rowDll As K = GetDLLObjectFromString(rows(0)(STR_DllRecord).ToString)
-                        Return rowDll
+                        Return GetDLLObjectFromString(rows(0)(STR_DllRecord).ToString)
                     End If
                 End With
             Catch ex As Exception
@@ -522,7 +521,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                 Dim retrieverType As Type = GetType(K)
 
                 'Use Activator to create an instance
-                Dim cacheUtilinstance As IMasterfileRetriever = DirectCast(System.Activator.CreateInstance(retrieverType, New Object() {String.Empty}), IMasterfileRetriever)
+                Dim retriever As IMasterfileRetriever = DirectCast(System.Activator.CreateInstance(retrieverType, New Object() {String.Empty}), IMasterfileRetriever)
 
                 Dim key As String = GetDistFYKey(dist, year)
                 ' When GetAll is running, the table is registered under the all-key so that GetAll
@@ -530,7 +529,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                 If GettingAllMasterfiles Then
                     key = GetAllKey()
                 End If
-                structureTable = GetStructureAsDataTableExpanded(cacheUtilinstance, key)
+                structureTable = GetStructureAsDataTableExpanded(retriever, key)
                 ' Callers read the result through Tables(key), not through the return value. This
                 ' table must therefore be added under the same key they compute, and it is added
                 ' before the records are fetched.
