@@ -46,7 +46,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                 Return New MasterfileCodeSpec(
                     16, 'Size
                     " "c, 'Pad char
-                    True, 'Pad char left
+                    True, 'Pad right
                     "MdcFieldName", 'Method 1,
                     "MdcName", 'Method 2,
                     "", 'Method 3,
@@ -69,7 +69,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                 Return New MasterfileCodeSpec(
                     2, 'Size
                     " "c, 'Pad char
-                    True, 'Pad char left
+                    True, 'Pad right
                     "Code", 'Method 1,
                     "Name", 'Method 2,
                     "Dist", 'Method 3,
@@ -92,7 +92,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                 Return New MasterfileCodeSpec(
                     2, 'Size
                     " "c, 'Pad char
-                    True, 'Pad char left
+                    True, 'Pad right
                     "Code", 'Method 1,
                     "Name", 'Method 2,
                     "Dist", 'Method 3,
@@ -115,7 +115,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                 Return New MasterfileCodeSpec(
                     2, 'Size
                     " "c, 'Pad char
-                    True, 'Pad char left
+                    True, 'Pad right
                     "Code", 'Method 1,
                     "Name", 'Method 2,
                     "Dist", 'Method 3,
@@ -138,7 +138,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                 Return New MasterfileCodeSpec(
                     6, 'Size
                     " "c, 'Pad char
-                    True, 'Pad char left
+                    True, 'Pad right
                     "ProgName", 'Method 1,
                     "ParmData", 'Method 2,
                     "DiNo", 'Method 3,
@@ -163,7 +163,7 @@ Partial Public NotInheritable Class MasterfileDataCache
                 Return New MasterfileCodeSpec(
                     2, 'Size
                     " "c, 'Pad char
-                    True, 'Pad char left
+                    True, 'Pad right
                     "DistNo", 'Method 1
                     "Description", 'Method 2
                     "", 'Method 3
