@@ -950,17 +950,17 @@ Public Class uctlPlacement
             Else
                 Dim SchedData As TELTANORSystem.Databases.PERPAY.D_SCHED_MATRIX = MasterfileDataCache.PERPAY_D_SCHED_MATRIX_CACHE.GetARecordAsDLL _
                                       (_District, _FiscalYear, SS, currRange, "00")
-                Dim strelement As String = Nothing
+                Dim amountText As String = Nothing
                 ' The matrix is read as 30 amounts. Index i is step i + 1, so Amount(0) is step
                 ' 01. A failed read or an out-of-range step skips only that entry.
                 For i As Integer = 0 To 29
 
                     Try
-                        strelement = String.Format("{0:f2}", SchedData.Amount(i)).PadLeft(14, " ")
+                        amountText = String.Format("{0:f2}", SchedData.Amount(i)).PadLeft(14, " ")
                         If IsValidStep(CStr(i + 1)) Then
                             newRow = _StepDataSet.NewRow
                             newRow.Item("Value") = CStr(i + 1).PadLeft(2, "0")
-                            newRow.Item("Description") = CStr(i + 1).PadLeft(2, "0") + " - " + strelement
+                            newRow.Item("Description") = CStr(i + 1).PadLeft(2, "0") + " - " + amountText
                             _StepDataSet.Rows.Add(newRow)
                         End If
                     Catch ex As Exception
