@@ -354,8 +354,7 @@ Partial Public NotInheritable Class MasterfileDataCache
     End Function
 
     Private Shared Function GetDistKey(dist As String) As String
-        Dim key As String = "Dist" & dist.PadLeft(3, "0"c)
-        Return key
+        Return "Dist" & dist.PadLeft(3, "0"c)
     End Function
 
     Private Shared Function GetDistFYKey(dist As String, FY As String) As String
