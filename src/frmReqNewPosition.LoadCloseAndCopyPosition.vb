@@ -90,7 +90,7 @@ Partial Public Class frmReqNewPosition
     ''' Load order matters. Status strip setup uses the function id and Mode. The account control
     ''' needs its dataset first. GetData must wait until the dropdowns are loaded.
     ''' </summary>
-    Private Sub Form1_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmReqNewPosition_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
 
         'Set function id for status strip settings
         GetFunctionId()

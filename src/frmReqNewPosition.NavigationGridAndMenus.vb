@@ -239,7 +239,7 @@ Partial Public Class frmReqNewPosition
         SaveData(False, False)
         _SavedClicked = False
     End Sub
-    Private Sub tsbClose_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbExit.Click, mnuExit.Click
+    Private Sub tsbExit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbExit.Click, mnuExit.Click
         Me.Close()
     End Sub
     Private Sub tsbPrintScreen_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbPrintScreen.Click, mnuPrint.Click

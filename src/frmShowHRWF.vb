@@ -92,11 +92,11 @@ Public Class frmShowHRWF
         SaveSettings()
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmShowHRWF_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         'set up button toolbar
         TELTANORGlobal.CloseProgress()
         ' Toolbar and menu images are set in code here rather than from the designer resources.
-        SeupToolbar()
+        SetupToolbar()
         ' setup menu icons
         SetupMenuIcons()
         ' Load settings for this form
@@ -536,7 +536,7 @@ Public Class frmShowHRWF
 
     End Sub
 
-    Private Sub SeupToolbar()
+    Private Sub SetupToolbar()
         ' Setup toolbar buttons
         tsbClose.ToolTipText = "Close [F12]"
         tsbClose.Image = GetTELTANORIcon("icoEXITS24").ToBitmap
